@@ -5,13 +5,6 @@ Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' The "A" aliases pass the path as an ANSI string, so characters outside the code page may not
-    ''' survive.
-    ''' </summary>
-    Private Declare Function AddFontResource Lib "gdi32" Alias "AddFontResourceA" (ByVal lpFileName As String) As Integer
-    Private Declare Function RemoveFontResource Lib "gdi32" Alias "RemoveFontResourceA" (ByVal lpFileName As String) As Integer
-
-    ''' <summary>
     ''' This walks an NE-format file: DOS header, NE header, resource table, then each font
     ''' resource. intFOLog must be open, and every exit passes through L0.
     ''' </summary>

@@ -1,0 +1,91 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Opens the real Main form as the program does and answers the modal dialogs it shows, so that
+''' no test waits on one.
+''' </summary>
+Friend Class Session
+    Implements IDisposable
+
+    Public ReadOnly Form As Main
+    ''' <summary>Caption and text of each dialog answered, in order.</summary>
+    Public ReadOnly Dialogs As New List(Of String)
+    ''' <summary>Acts on an open dialog; by default its first button is clicked.</summary>
+    Public Answer As Action(Of Form) = Sub(dialog) ClickButton(dialog, Nothing)
+    Private WithEvents Watch As New Timer With {.Interval = 20}
+
+    ''' <summary>
+    ''' The settings are put back to their defaults, past the first run, before the form loads;
+    ''' setup may change them first.
+    ''' </summary>
+    Public Sub New(Optional ByVal setup As Action(Of Global.FontOrg3.My.MySettings) = Nothing, Optional ByVal firstRun As Boolean = False)
+        Global.FontOrg3.My.MySettings.Default.Reset()
+        Global.FontOrg3.My.MySettings.Default.optFirstRun = firstRun
+        If setup IsNot Nothing Then setup(Global.FontOrg3.My.MySettings.Default)
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        Watch.Start()
+        Form = New Main()
+        Form.Show()
+        Application.DoEvents()
+    End Sub
+
+    Private Sub Watch_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Watch.Tick
+        For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If open.Modal AndAlso open.Visible Then
+                Dim text As FieldInfo = open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dialogs.Add(open.Text & ": " & If(text Is Nothing, "", CStr(text.GetValue(open))))
+                Answer(open)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Clicks the dialog's button with this text, or its first button.</summary>
+    Public Shared Sub ClickButton(ByVal dialog As Form, ByVal text As String)
+        Dim buttons As New List(Of Button)
+        Dim field As FieldInfo = dialog.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If field IsNot Nothing Then buttons.AddRange(CType(field.GetValue(dialog), Button()).Where(Function(b) b IsNot Nothing))
+        buttons.AddRange(dialog.Controls.OfType(Of Button)())
+        buttons.First(Function(b) text Is Nothing OrElse b.Text = text).PerformClick()
+    End Sub
+
+    ''' <summary>Chooses an item of a level box the way a user does: focus, pick, commit.</summary>
+    Public Shared Sub Choose(ByVal box As ComboBox, ByVal item As String)
+        Raise(box, "OnGotFocus")
+        box.SelectedItem = item
+        Raise(box, "OnSelectionChangeCommitted")
+    End Sub
+
+    Private Shared Sub Raise(ByVal box As ComboBox, ByVal method As String)
+        GetType(ComboBox).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Form.IsDisposed Then Form.Close()
+        Watch.Dispose()
+        ' The program's files (Temp.log, Debug.log) stay open until its process ends; they are
+        ' closed here as the end of that process would.
+        GetType(FileSystem).GetMethod("CloseAllFiles", BindingFlags.NonPublic Or BindingFlags.Static, Nothing, {GetType(Assembly)}, Nothing).Invoke(Nothing, {GetType(Main).Assembly})
+    End Sub
+End Class
+
+''' <summary>A fresh folder under the system's temporary folder, with helpers to fill it.</summary>
+Friend Class Folder
+    Public ReadOnly Path As String = IO.Path.Combine(IO.Path.GetTempPath(), "fo3-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(Path)
+    End Sub
+
+    Public Function Item(ByVal relative As String) As String
+        Return IO.Path.Combine(Path, relative)
+    End Function
+
+    ''' <summary>Copies a file into the folder under a name, making its subfolder.</summary>
+    Public Function Add(ByVal relative As String, ByVal source As String) As String
+        Directory.CreateDirectory(IO.Path.GetDirectoryName(Item(relative)))
+        File.Copy(source, Item(relative))
+        Return Item(relative)
+    End Function
+End Class
