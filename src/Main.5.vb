@@ -169,7 +169,7 @@ Partial Public Class Main
             Case "Leave Alone", "" ' do nothing
                 Print(intFOLog, " ignored")
             Case "Delete to Recycle Bin"
-                My.Computer.FileSystem.DeleteFile(foundfile, UIOption.OnlyErrorDialogs, RecycleOption.SendToRecycleBin)
+                FileIO.FileSystem.DeleteFile(foundfile, UIOption.OnlyErrorDialogs, RecycleOption.SendToRecycleBin)
                 Print(intFOLog, " *Recycled*")
                 intDuplicateDeleted += 1
                 If ext = ".pfb" Then
@@ -178,7 +178,7 @@ Partial Public Class Main
                 End If
             Case "Delete directly"
                 Try
-                    My.Computer.FileSystem.DeleteFile(foundfile, UIOption.OnlyErrorDialogs, RecycleOption.DeletePermanently)
+                    FileIO.FileSystem.DeleteFile(foundfile, UIOption.OnlyErrorDialogs, RecycleOption.DeletePermanently)
                 Catch ex As Exception
                     ' The result markers are written without a line break, so a failure is logged
                     ' as " NOT *DELETED*" on the file's log line.
@@ -209,7 +209,7 @@ Partial Public Class Main
                 Print(intFOLog, " ignored")
 
             Case "Delete to Recycle Bin"
-                My.Computer.FileSystem.DeleteFile(foundfile, UIOption.OnlyErrorDialogs, RecycleOption.SendToRecycleBin)
+                FileIO.FileSystem.DeleteFile(foundfile, UIOption.OnlyErrorDialogs, RecycleOption.SendToRecycleBin)
                 Print(intFOLog, " *Recycled*")
                 intInvalidDeleted += 1
                 If ext = ".pfb" Then
@@ -217,7 +217,7 @@ Partial Public Class Main
                 End If
 
             Case "Delete directly"
-                My.Computer.FileSystem.DeleteFile(foundfile, UIOption.OnlyErrorDialogs, RecycleOption.DeletePermanently)
+                FileIO.FileSystem.DeleteFile(foundfile, UIOption.OnlyErrorDialogs, RecycleOption.DeletePermanently)
                 Print(intFOLog, " *DELETED*")
                 intInvalidDeleted += 1
                 If ext = ".pfb" Then
@@ -264,9 +264,9 @@ Partial Public Class Main
                 str = strMethod
                 Select Case str
                     Case "Recycle"
-                        My.Computer.FileSystem.DeleteFile(companion, UIOption.OnlyErrorDialogs, RecycleOption.SendToRecycleBin)
+                        FileIO.FileSystem.DeleteFile(companion, UIOption.OnlyErrorDialogs, RecycleOption.SendToRecycleBin)
                     Case "Directly"
-                        My.Computer.FileSystem.DeleteFile(companion, UIOption.OnlyErrorDialogs, RecycleOption.DeletePermanently)
+                        FileIO.FileSystem.DeleteFile(companion, UIOption.OnlyErrorDialogs, RecycleOption.DeletePermanently)
                 End Select
             End If
         Next

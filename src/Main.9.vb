@@ -196,8 +196,13 @@ Partial Public Class Main
         xclose(0) = fname
         FileClose(xclose)
 
-        ' Opens the report with the default handler for .htm.
-        Process.Start(strLogFilePath + "\" + "FontOrg.htm")
+        ' Opens the report with the default handler for .htm. Mono hands no document to the
+        ' desktop's opener, so there the opener, xdg-open, is started itself.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", """" + strLogFilePath + "/" + "FontOrg.htm" + """")
+        Else
+            Process.Start(strLogFilePath + "\" + "FontOrg.htm")
+        End If
 
     End Sub
     Private Function StringFromUnicode(ByVal strIn As String) As String

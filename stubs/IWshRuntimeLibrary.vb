@@ -33,7 +33,9 @@ Namespace Global.IWshRuntimeLibrary
         ''' </summary>
         Public Sub Save() Implements IWshShortcut.Save
             Const HasLinkInfo As Integer = &H2, HasName As Integer = &H4, IsUnicode As Integer = &H80
-            Dim basePath() As Byte = System.Text.Encoding.Default.GetBytes(TargetPath & vbNullChar)
+            ' Like the Windows Script Host, the target is stored as a full path of this system.
+            Dim target As New System.IO.FileInfo(TargetPath.Replace("\"c, System.IO.Path.DirectorySeparatorChar))
+            Dim basePath() As Byte = System.Text.Encoding.Default.GetBytes(target.FullName & vbNullChar)
             Dim volumeIdSize As Integer = &H11
             Dim linkInfoSize As Integer = &H1C + volumeIdSize + basePath.Length + 1
 
@@ -45,11 +47,10 @@ Namespace Global.IWshRuntimeLibrary
                 w.Write(HasLinkInfo Or HasName Or IsUnicode)
                 w.Write(&H20)
                 w.Write(New Byte(23) {})
-                Dim target As New System.IO.FileInfo(TargetPath)
                 w.Write(CInt(If(target.Exists, target.Length, 0)))
                 w.Write(0)
                 w.Write(1)
-                w.Write(New Byte(9) {})
+                w.Write(New Byte(11) {})
 
                 ' LinkInfo: header, VolumeID of a fixed drive with an empty label, then the local
                 ' base path and an empty common path suffix.

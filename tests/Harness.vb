@@ -50,6 +50,22 @@ Friend Class Session
         buttons.First(Function(b) text Is Nothing OrElse b.Text = text).PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Fills the form as a user does for a run: source, destination, every font type, and the
+    ''' sort levels in order.
+    ''' </summary>
+    Public Sub Prepare(ByVal source As String, ByVal dest As String, ByVal ParamArray levels As String())
+        Form.cboSource.Text = source
+        Form.cboDestination.Text = dest
+        For Each box As CheckBox In {Form.cbTTF, Form.cbOTF, Form.cbRaster, Form.cbType1}
+            box.Checked = True
+        Next
+        Dim boxes As ComboBox() = {Form.cboLevel1, Form.cboLevel2, Form.cboLevel3, Form.cboLevel4}
+        For i As Integer = 0 To levels.Length - 1
+            Choose(boxes(i), levels(i))
+        Next
+    End Sub
+
     ''' <summary>Chooses an item of a level box the way a user does: focus, pick, commit.</summary>
     Public Shared Sub Choose(ByVal box As ComboBox, ByVal item As String)
         Raise(box, "OnGotFocus")
