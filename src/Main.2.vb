@@ -150,7 +150,7 @@ Partial Public Class Main
                 Case "Foundry"
                     ' An empty value is replaced by strUnknownFoundry so that the level always
                     ' gets a folder name.
-                    strLevels(intLevel - 1) = CStr(IIf(foundry IsNot "", foundry, strUnknownFoundry))
+                    strLevels(intLevel - 1) = CStr(IIf(foundry <> "", foundry, strUnknownFoundry))
                 Case "Designer"
                     strLevels(intLevel - 1) = CStr(IIf(designer <> "", designer, strUnknownDesigner))
                 Case "Family"
@@ -159,7 +159,7 @@ Partial Public Class Main
                     ' Left gives an empty string for an empty name, so that level comes out empty.
                     ' Left never fails on a short string.
                     strLevels(intLevel - 1) = Strings.Left(UCase(fName), 1)
-                Case "Alpha by Font x2"
+                Case "Alpha by Font x 2"
                     ' Left returns what there is when the name is shorter, so "A" gives "A" and
                     ' "ab" gives "AB".
                     strLevels(intLevel - 1) = Strings.Left(UCase(fName), 2)

@@ -399,18 +399,16 @@ Partial Public Class Main
 
 
                 Case "Pan Serif"
-                    ' Values 0 to 16 are used as indexes, so arStrPanSerif needs at least 17
-                    ' entries. Anything else maps to entry 1.
-                    If intPanose(1) >= 0 AndAlso intPanose(1) <= 16 Then
+                    ' Values 0 to 15 index arStrPanSerif. Anything else maps to entry 1.
+                    If intPanose(1) >= 0 AndAlso intPanose(1) <= UBound(arStrPanSerif) Then
                         s.Append(arStrPanSerif(intPanose(1)) & "\")
                     Else
                         s.Append(arStrPanSerif(1) & "\")
                     End If
 
                 Case "Pan Weight"
-                    ' HMARGIN is 12, so weights 0 to 12 index arStrPanWeight directly, and that
-                    ' array needs at least 13 entries.
-                    If intPanose(2) >= 0 AndAlso intPanose(2) <= HMARGIN Then
+                    ' Weights 0 to 11 index arStrPanWeight directly. Anything else maps to entry 1.
+                    If intPanose(2) >= 0 AndAlso intPanose(2) <= UBound(arStrPanWeight) Then
                         s.Append(arStrPanWeight(intPanose(2)) & "\")
                     Else
                         s.Append(arStrPanWeight(1) & "\")

@@ -18,6 +18,12 @@ Partial Public Class Main
         Dim strResponse As DialogResult
 
         optCancel = False
+        ' Each run counts and lists only its own files.
+        intInvalidDeleted = 0 : intDuplicateDeleted = 0 : intFonMoved = 0 : intTTCMoved = 0
+        intTTFMoved = 0 : intOTFMoved = 0 : intT1Moved = 0 : intT1Unpaired = 0
+        ReDim arFoundryCounter(UBound(arFoundryCounter))
+        ReDim arDesignerCounter(UBound(arDesignerCounter))
+        alWork.Clear()
         boResetSource = True
         boResetDestination = True
 
@@ -89,7 +95,7 @@ Partial Public Class Main
             Exit Sub
         End If
 
-        strLogFilePath = cboDestination.Text
+        strLogFilePath = IIf(strlogfiles <> "", strlogfiles, cboDestination.Text).ToString
 
         ' The trailing backslash is stripped because the log file names are appended with their
         ' own leading backslash.
@@ -331,7 +337,6 @@ Partial Public Class Main
 
         If boolUnkLog Or boolExtUnkLog Then FileClose(intUnkLog)
         FileClose(intFOLog)
-        FileClose(intTempLog)
 
         btnStart.Text = "Start"
         btnClose.Text = "Exit"

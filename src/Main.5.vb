@@ -12,7 +12,7 @@ Partial Public Class Main
         If strArg.Length > 1 Then
             For i = 1 To strArg.Length - 1
                 Select Case strArg(i)
-                    Case "/d", "/D'" ' delete this application's entries from the registry !!!
+                    Case "/d", "/D" ' delete this application's entries from the registry !!!
                         Try
                             DeleteSetting(My.Application.Info.Title, "Settings")
                             Dim regDeletedMsg As String = "FontOrgs entries have been deleted from the registry"
@@ -163,10 +163,10 @@ Partial Public Class Main
 
         Dim ext As String = System.IO.Path.GetExtension(foundfile)
 
-        ' An empty option behaves like "Leave Alone", so nothing is deleted before options are
+        ' An empty option behaves like "Leave alone", so nothing is deleted before options are
         ' set.
         Select Case strDeleteDuplicates
-            Case "Leave Alone", "" ' do nothing
+            Case "Leave alone", "" ' do nothing
                 Print(intFOLog, " ignored")
             Case "Delete to Recycle Bin"
                 FileIO.FileSystem.DeleteFile(foundfile, UIOption.OnlyErrorDialogs, RecycleOption.SendToRecycleBin)
@@ -205,7 +205,7 @@ Partial Public Class Main
         Print(intFOLog, ErrorMessage)
 
         Select Case strDeleteInvalid
-            Case "Leave Alone", "" ' do nothing
+            Case "Leave alone", "" ' do nothing
                 Print(intFOLog, " ignored")
 
             Case "Delete to Recycle Bin"
@@ -229,12 +229,10 @@ Partial Public Class Main
                 ' folder.
                 My.Computer.FileSystem.RenameFile(foundfile, "(Dup) " & NoExt & ext)
 
-            Case "Rename Invalid in Source Directory"
+            Case "Rename in Source Directory"
                 My.Computer.FileSystem.RenameFile(foundfile, "(Inv) " & NoExt & ext)
 
-            ' The trailing space is part of the option text and must match exactly for this case
-            ' to run.
-            Case "Move to Invalid Files "
+            Case "Move to Invalid Files"
                 PutOneFile(foundfile, "\_Invalid\")
 
         End Select

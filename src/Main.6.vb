@@ -190,10 +190,11 @@ Partial Public Class Main
             If boolDebugLog Then PrintLine(intDebugLog, String.Format("Subdirectories = {0}", optSubdirectories))
             optDupe = My.Settings.optDupe
             optMove = My.Settings.optMove
+            COPY = Not optMove
             optUseAssumptions = My.Settings.optAssumption
             optOverrideReality = My.Settings.optOverrideReality
             optlogfiles = My.Settings.optLogFiles
-            strlogfiles = My.Settings.strLogFiles
+            strlogfiles = IIf(optlogfiles, My.Settings.strLogFiles, "").ToString
             optlink = My.Settings.optLink
             optsound = My.Settings.optSound
             strsound = My.Settings.strSound
@@ -257,38 +258,40 @@ Partial Public Class Main
 
         PrintLine(intFOLog, "These foundries (right column) had a number of files (left column) moved into them.")
         PrintLine(intFOLog, "")
-        ' Counts are grouped by the name in column 1. A line is printed only when the name
-        ' changes, and it holds the previous group's total, so entries for the same foundry must
-        ' be adjacent to be summed.
-        For i = 1 To intFoundry
+        ' Counts are grouped by the name in column 1. A group's line is printed when the name
+        ' changes and after the last row, so entries for the same foundry must be adjacent to be
+        ' summed.
+        For i = 0 To intFoundry
             If arFoundryCounter(i) > 0 Then
                 If strfoundry = arFoundry(i, 1) Then
                     intcounter += arFoundryCounter(i)
                 Else
                     ' {0,15:d} right-aligns the count in 15 columns and {1,-45} left-pads the name
                     ' to 45. Example: a count of 3 prints as 14 spaces and "3".
-                    PrintLine(intFOLog, String.Format("{0,15:d}    {1,-45}", intcounter, strfoundry))
+                    If intcounter > 0 Then PrintLine(intFOLog, String.Format("{0,15:d}    {1,-45}", intcounter, strfoundry))
                     strfoundry = arFoundry(i, 1)
                     intcounter = arFoundryCounter(i)
                 End If
             End If
         Next i
+        If intcounter > 0 Then PrintLine(intFOLog, String.Format("{0,15:d}    {1,-45}", intcounter, strfoundry))
 
         PrintLine(intFOLog, vbCrLf & "These designers (right column) had a number of files (left column) moved into them." & vbCrLf)
 
-        ' strfoundry and intcounter are not reset here. The first line this loop prints holds the
-        ' group still pending from the foundry loop.
-        For i = 1 To intDesigner
+        strfoundry = ""
+        intcounter = 0
+        For i = 0 To intDesigner
             If arDesignerCounter(i) > 0 Then
                 If strfoundry = arDesigner(i, 1) Then
                     intcounter += arDesignerCounter(i)
                 Else
-                    PrintLine(intFOLog, String.Format("{0,15:d}    {1,-45}", intcounter, strfoundry))
+                    If intcounter > 0 Then PrintLine(intFOLog, String.Format("{0,15:d}    {1,-45}", intcounter, strfoundry))
                     strfoundry = arDesigner(i, 1)
                     intcounter = arDesignerCounter(i)
                 End If
             End If
         Next i
+        If intcounter > 0 Then PrintLine(intFOLog, String.Format("{0,15:d}    {1,-45}", intcounter, strfoundry))
 
     End Sub
 

@@ -199,7 +199,7 @@ Partial Class frmOptions
         '
         Me.cboInvalid.DataBindings.Add(New System.Windows.Forms.Binding("Text", My.MySettings.Default, "optInvalid", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.cboInvalid.FormattingEnabled = True
-        Me.cboInvalid.Items.AddRange(New Object() {"Leave alone", "Delete to Recycle Bin", "Delete directly", "Rename in Source Directory", "Move to Invalid Files "})
+        Me.cboInvalid.Items.AddRange(New Object() {"Leave alone", "Delete to Recycle Bin", "Delete directly", "Rename in Source Directory", "Move to Invalid Files"})
         Me.cboInvalid.Location = New System.Drawing.Point(31, 87)
         Me.cboInvalid.Name = "cboInvalid"
         Me.cboInvalid.Size = New System.Drawing.Size(141, 21)

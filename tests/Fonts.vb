@@ -5,6 +5,8 @@ Friend Module Fonts
     Public Const Nimbus As String = "/usr/share/fonts/opentype/urw-base35/NimbusSans-Regular.otf"
     Public Const Type1 As String = "/usr/share/fonts/type1/urw-base35/NimbusRoman-Regular"
     Public Const Raster As String = "/usr/share/wine/fonts/sserife.fon"
+    ''' <summary>A TrueType font whose names and vendor ID match no row of the data files.</summary>
+    Public Const Courier As String = "/usr/share/wine/fonts/courier.ttf"
 
     ''' <summary>
     ''' The source tree of the sorting tests: a .ttf, a .ttc, an .otf, a .fon, a .pfb with its
@@ -22,6 +24,19 @@ Friend Module Fonts
         File.WriteAllText(source.Item("junk.ttf"), "this is not a font")
         source.Add("sub/copy.ttf", DejaVu)
         Return source
+    End Function
+
+    ''' <summary>A copy of DejaVu Sans whose PANOSE serif style and weight are set to these values.</summary>
+    Public Function WithPanose(ByVal serif As Byte, ByVal weight As Byte) As Byte()
+        Dim font As Byte() = File.ReadAllBytes(DejaVu)
+        For entry As Integer = 12 To 12 + 16 * (font(4) * 256 + font(5)) - 1 Step 16
+            If Text.Encoding.ASCII.GetString(font, entry, 4) = "OS/2" Then
+                Dim table As Integer = (CInt(font(entry + 8)) << 24) Or (CInt(font(entry + 9)) << 16) Or (CInt(font(entry + 10)) << 8) Or font(entry + 11)
+                font(table + 33) = serif
+                font(table + 34) = weight
+            End If
+        Next
+        Return font
     End Function
 
     ''' <summary>

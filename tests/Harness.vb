@@ -18,11 +18,15 @@ Friend Class Session
 
     ''' <summary>
     ''' The settings are put back to their defaults, past the first run, before the form loads;
-    ''' setup may change them first.
+    ''' setup may change them first. A restart starts from the settings saved last instead.
     ''' </summary>
-    Public Sub New(Optional ByVal setup As Action(Of Global.FontOrg3.My.MySettings) = Nothing, Optional ByVal firstRun As Boolean = False)
-        Global.FontOrg3.My.MySettings.Default.Reset()
-        Global.FontOrg3.My.MySettings.Default.optFirstRun = firstRun
+    Public Sub New(Optional ByVal setup As Action(Of Global.FontOrg3.My.MySettings) = Nothing, Optional ByVal firstRun As Boolean = False, Optional ByVal restart As Boolean = False)
+        If restart Then
+            Global.FontOrg3.My.MySettings.Default.Reload()
+        Else
+            Global.FontOrg3.My.MySettings.Default.Reset()
+            Global.FontOrg3.My.MySettings.Default.optFirstRun = firstRun
+        End If
         If setup IsNot Nothing Then setup(Global.FontOrg3.My.MySettings.Default)
         WindowsFormsSynchronizationContext.AutoInstall = False
         Watch.Start()
@@ -79,12 +83,32 @@ Friend Class Session
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Form.IsDisposed Then Form.Close()
+        Form.Dispose()
         Watch.Dispose()
         ' The program's files (Temp.log, Debug.log) stay open until its process ends; they are
         ' closed here as the end of that process would.
         GetType(FileSystem).GetMethod("CloseAllFiles", BindingFlags.NonPublic Or BindingFlags.Static, Nothing, {GetType(Assembly)}, Nothing).Invoke(Nothing, {GetType(Main).Assembly})
     End Sub
 End Class
+
+''' <summary>
+''' Starts the program again with these command-line arguments (this test program in its child
+''' role, see Program) past the first run, and returns what it printed.
+''' </summary>
+Friend Module CommandLine
+    Public Function Start(ByVal ParamArray args As String()) As String
+        Global.FontOrg3.My.MySettings.Default.Reset()
+        Global.FontOrg3.My.MySettings.Default.optFirstRun = False
+        Global.FontOrg3.My.MySettings.Default.Save()
+        Dim info As New ProcessStartInfo("mono", String.Join(" ", {Reflection.Assembly.GetEntryAssembly().Location}.Concat(args).Select(Function(a) """" & a & """"))) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        info.EnvironmentVariables("FONTORG3_CHILD") = "1"
+        Dim child As Process = Process.Start(info)
+        Dim printed As String = child.StandardOutput.ReadToEnd()
+        child.WaitForExit()
+        Global.FontOrg3.My.MySettings.Default.Reload()
+        Return printed
+    End Function
+End Module
 
 ''' <summary>A fresh folder under the system's temporary folder, with helpers to fill it.</summary>
 Friend Class Folder

@@ -9,7 +9,7 @@ Public Class SortTests
         Dim source As Folder = SourceTree(), dest As New Folder()
         Using s As New Session(Sub(m)
                                    m.optMove = True : m.optSubdirectories = True : m.optDupe = True
-                                   m.optExact = "Delete to Recycle Bin" : m.optInvalid = "Move to Invalid Files "
+                                   m.optExact = "Delete to Recycle Bin" : m.optInvalid = "Move to Invalid Files"
                                End Sub)
             s.Prepare(source.Path, dest.Path, "Font Type", "Foundry")
             s.Form.btnStart.PerformClick()
@@ -66,7 +66,7 @@ Public Class SortTests
         Dim source As New Folder(), dest As New Folder()
         source.Add("DejaVuSans.ttf", DejaVu)
         source.Add("NimbusSans-Regular.otf", Nimbus)
-        Using s As New Session()
+        Using s As New Session(Sub(m) m.optMove = True)
             s.Prepare(source.Path, dest.Path, "Font Type", "Foundry")
             s.Form.btnList.PerformClick()
             Dim page As String = File.ReadAllText(dest.Item("FontOrg.htm"))
