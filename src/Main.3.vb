@@ -256,7 +256,7 @@ Partial Public Class Main
         End If
 
         r0 = FreeFile()
-        FileOpen(r0, Application.StartupPath & "\NewDesigners.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
+        FileOpen(r0, Application.StartupPath & "\newdesigners.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
         ' The marker goes on the first line because only the first line is checked to detect a
         ' reversed file.
         PrintLine(r0, "# reversed")

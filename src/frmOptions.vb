@@ -73,7 +73,9 @@ Public Class frmOptions
         End If
     End Sub
     Private Sub btnOptCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOptCancel.Click
-        ' Closes without reverting the in-memory settings; the Reload on the next Load does that.
+        ' The bound controls have already written the edits into My.Settings, so they are
+        ' discarded here.
+        My.Settings.Reload()
         Me.Close()
     End Sub
 

@@ -3,6 +3,20 @@ Public Class CommandLineTests
     Private Shared ReadOnly Title As String = New ApplicationServices.AssemblyInfo(Reflection.Assembly.GetEntryAssembly()).Title
 
     <Fact>
+    Public Sub SwitchesTurnOnLogsAFolderBecomesTheSourceAndAnythingElseAsks()
+        Dim source As New Folder()
+        Dim debugLog As String = Path.Combine(Application.StartupPath, "Debug.log")
+        File.Delete(debugLog)
+        Dim printed As String = CommandLine.Start("/2", source.Path, "/q")
+        Assert.Contains("Foundry 2  adobe  Adobe", File.ReadAllText(debugLog))
+        Assert.Contains("Designer 2  hermann zapf  Hermann Zapf", File.ReadAllText(debugLog))
+        Assert.Contains("Source " & source.Path, printed)
+        Assert.Contains(source.Path.ToLower(), printed.Substring(printed.IndexOf("History ")).ToLower())
+        Assert.Contains("Dialog Unknown command line option: An unknown command line option" & vbCrLf & "/q", printed)
+        Assert.Contains("Visible True", printed)
+    End Sub
+
+    <Fact>
     Public Sub SlashDDeletesTheSettingsAndCloses()
         SaveSetting(Title, "Settings", "strSound", "chimes.wav")
         Dim printed As String = CommandLine.Start("/D")
