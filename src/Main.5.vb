@@ -164,8 +164,8 @@ Partial Public Class Main
         Dim ext As String = System.IO.Path.GetExtension(foundfile)
 
         ' An empty option behaves like "Leave alone", so nothing is deleted before options are
-        ' set.
-        Select Case strDeleteDuplicates
+        ' set, and a listing touches no file.
+        Select Case IIf(LIST, "", strDeleteDuplicates)
             Case "Leave alone", "" ' do nothing
                 Print(intFOLog, " ignored")
             Case "Delete to Recycle Bin"
@@ -204,7 +204,7 @@ Partial Public Class Main
         ' log line.
         Print(intFOLog, ErrorMessage)
 
-        Select Case strDeleteInvalid
+        Select Case IIf(LIST, "", strDeleteInvalid)
             Case "Leave alone", "" ' do nothing
                 Print(intFOLog, " ignored")
 

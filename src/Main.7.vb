@@ -352,8 +352,8 @@ L0:     'goto point for errors
             Print(intFOLog, "unable to install")
             strDestinationDirectory = "\_invalid\"
             ' A font that will not install is still copied or moved below, but into "\_invalid\"
-            ' and without assumption lookup.
-            GoTo L0
+            ' and without assumption lookup; a listing leaves it.
+            If LIST Then GoTo L1 Else GoTo L0
         End If
 
         If optUseAssumptions Then

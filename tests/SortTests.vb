@@ -4,13 +4,17 @@ Public Class SortTests
         Return Directory.GetFiles(folder.Path, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(folder.Path.Length + 1)).OrderBy(Function(f) f, StringComparer.Ordinal).ToArray()
     End Function
 
+    ''' <summary>The options as the first run sets them.</summary>
+    Private Shared ReadOnly FirstRunOptions As Action(Of Global.FontOrg3.My.MySettings) =
+        Sub(m)
+            m.optMove = True : m.optSubdirectories = True : m.optDupe = True
+            m.optExact = "Delete to Recycle Bin" : m.optInvalid = "Move to Invalid Files"
+        End Sub
+
     <Fact>
     Public Sub StartSortsEachFontIntoTheFoldersOfItsLevels()
         Dim source As Folder = SourceTree(), dest As New Folder()
-        Using s As New Session(Sub(m)
-                                   m.optMove = True : m.optSubdirectories = True : m.optDupe = True
-                                   m.optExact = "Delete to Recycle Bin" : m.optInvalid = "Move to Invalid Files"
-                               End Sub)
+        Using s As New Session(FirstRunOptions)
             s.Prepare(source.Path, dest.Path, "Font Type", "Foundry")
             s.Form.btnStart.PerformClick()
             Assert.Equal("Finished!", s.Form.tsStatus.Text)
@@ -62,11 +66,11 @@ Public Class SortTests
     End Sub
 
     <Fact>
-    Public Sub ListWritesTheCrossReferenceAndMovesNothingThenStartMoves()
-        Dim source As New Folder(), dest As New Folder()
-        source.Add("DejaVuSans.ttf", DejaVu)
-        source.Add("NimbusSans-Regular.otf", Nimbus)
-        Using s As New Session(Sub(m) m.optMove = True)
+    Public Sub ListWritesTheCrossReferenceAndTouchesNoFileThenStartMoves()
+        Dim source As Folder = SourceTree(), dest As New Folder()
+        File.WriteAllText(source.Item("bad.pfb"), "not a font")
+        Dim before As String() = Files(source)
+        Using s As New Session(FirstRunOptions)
             s.Prepare(source.Path, dest.Path, "Font Type", "Foundry")
             s.Form.btnList.PerformClick()
             Dim page As String = File.ReadAllText(dest.Item("FontOrg.htm"))
@@ -76,7 +80,7 @@ Public Class SortTests
             Assert.Contains("<span class = ind25>URW</span>", page)
             Assert.Contains("DejaVuSans.ttf""><em>DejaVuSans</em></a>", page)
             Assert.Contains("NimbusSans-Regular.otf""><em>NimbusSans-Regular</em></a>", page)
-            Assert.Equal(2, Files(source).Length)
+            Assert.Equal(before, Files(source))
 
             s.Form.btnStart.PerformClick()
         End Using
