@@ -66,6 +66,8 @@ Partial Public Class Main
                         boolExtUnkLog = True
                         boolUnkLog = True
 
+                    Case "/d", "/D" ' taken by the first pass
+
                     ' Any argument that is not a known switch is taken as a source folder if that
                     ' folder exists. Otherwise the user may continue or stop loading.
                     Case Else

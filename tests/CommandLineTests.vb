@@ -21,6 +21,7 @@ Public Class CommandLineTests
         SaveSetting(Title, "Settings", "strSound", "chimes.wav")
         Dim printed As String = CommandLine.Start("/D")
         Assert.Contains("Dialog Registry Deletion: FontOrgs entries have been deleted from the registry", printed)
+        Assert.DoesNotContain("Unknown command line option", printed)
         Assert.Contains("Visible False", printed)
         Assert.Equal("", GetSetting(Title, "Settings", "strSound"))
     End Sub
