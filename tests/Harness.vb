@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
@@ -28,7 +26,6 @@ Friend Class Session
             Global.FontOrg3.My.MySettings.Default.optFirstRun = firstRun
         End If
         If setup IsNot Nothing Then setup(Global.FontOrg3.My.MySettings.Default)
-        WindowsFormsSynchronizationContext.AutoInstall = False
         Watch.Start()
         Form = New Main()
         Form.Show()
