@@ -120,9 +120,8 @@ Friend Class Folder
     End Function
 
     ''' <summary>Copies a file into the folder under a name, making its subfolder.</summary>
-    Public Function Add(ByVal relative As String, ByVal source As String) As String
+    Public Sub Add(ByVal relative As String, ByVal source As String)
         Directory.CreateDirectory(IO.Path.GetDirectoryName(Item(relative)))
         File.Copy(source, Item(relative))
-        Return Item(relative)
-    End Function
+    End Sub
 End Class
