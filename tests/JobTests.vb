@@ -72,19 +72,36 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub CancelStopsTheRun()
+    Public Sub PauseHoldsTheRunAndCancelStopsIt()
         Dim source As Folder = SourceTree(), dest As New Folder()
+        Dim fonts As String() = {"DejaVuSans.ttf", "Serif.ttc", "NimbusSans-Regular.otf", "sserife.fon", "NimbusRoman.pfb"}
+        Dim keptWhilePaused As Integer = -1
         Using s As New Session(Sub(m) m.optMove = True)
             s.Prepare(source.Path, dest.Path, "Font Type")
-            Using cancel As New Timer With {.Interval = 1}
-                AddHandler cancel.Tick, Sub() If s.Form.btnClose.Text = "Cancel" Then s.Form.btnClose.PerformClick()
-                cancel.Start()
+            ' At the first file, whichever the folder lists first, the run is paused; while it
+            ' waits, Resume and Cancel are clicked.
+            AddHandler s.Form.tsStatus.TextChanged, Sub()
+                                                        If s.Form.tsStatus.Text.StartsWith("Processing") AndAlso keptWhilePaused < 0 Then
+                                                            keptWhilePaused = 0
+                                                            s.Form.btnStart.PerformClick()
+                                                        End If
+                                                    End Sub
+            Using resumer As New Timer With {.Interval = 50}
+                AddHandler resumer.Tick, Sub()
+                                            If s.Form.btnStart.Text <> "Resume" Then Return
+                                            keptWhilePaused = fonts.Count(Function(f) File.Exists(source.Item(f)))
+                                            s.Form.btnStart.PerformClick()
+                                            s.Form.btnClose.PerformClick()
+                                        End Sub
+                resumer.Start()
                 s.Form.btnStart.PerformClick()
             End Using
             Assert.Equal("Exit", s.Form.btnClose.Text)
         End Using
+        Assert.Equal(fonts.Length, keptWhilePaused)
         Assert.Contains("User interrupted operation", File.ReadAllText(dest.Item("FontOrg.log")))
-        Assert.True(File.Exists(source.Item("DejaVuSans.ttf")))
+        ' The file in hand when Cancel came is finished; every other font stays in the source.
+        Assert.True(fonts.Count(Function(f) File.Exists(source.Item(f))) >= fonts.Length - 1)
     End Sub
 
     <Fact>
