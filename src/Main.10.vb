@@ -352,6 +352,9 @@ Partial Public Class Main
         End While
         cboSource.Text = Nothing
         cboDestination.Text = Nothing
+        My.Settings.mruSource = ""
+        My.Settings.mruDestination = ""
+        My.Settings.Save()
 
         Dim msg As String = "All default entries have been deleted."
         Dim style As MsgBoxStyle = MsgBoxStyle.Information

@@ -247,9 +247,10 @@ Partial Public Class Main
             style = CType(MsgBoxStyle.YesNo, MsgBoxStyle)
             response = MsgBox(msg, style, "File Error")
             If response = MsgBoxResult.Yes Then
-                ' The current file is renamed first to free the name designers.txt. This restores
-                ' only if designers.old, written by an earlier conversion, still exists.
-                My.Computer.FileSystem.RenameFile(Application.StartupPath & "\designers.txt", "newdesigners.old")
+                ' The current file is renamed first to free the name designers.txt, replacing the
+                ' newdesigners.old of an earlier restore. This restores only if designers.old,
+                ' written by an earlier conversion, still exists.
+                My.Computer.FileSystem.MoveFile(Application.StartupPath & "\designers.txt", Application.StartupPath & "\newdesigners.old", True)
                 My.Computer.FileSystem.RenameFile(Application.StartupPath & "\designers.old", "designers.txt")
             End If
             Exit Sub

@@ -20,7 +20,7 @@ Partial Public Class Main
         optCancel = False
         ' Each run counts and lists only its own files.
         intInvalidDeleted = 0 : intDuplicateDeleted = 0 : intFonMoved = 0 : intTTCMoved = 0
-        intTTFMoved = 0 : intOTFMoved = 0 : intT1Moved = 0 : intT1Unpaired = 0
+        intTTFMoved = 0 : intOTFMoved = 0 : intT1Moved = 0 : intT1Unpaired = 0 : intFilesSelected = 0
         ReDim arFoundryCounter(UBound(arFoundryCounter))
         ReDim arDesignerCounter(UBound(arDesignerCounter))
         alWork.Clear()
@@ -28,7 +28,6 @@ Partial Public Class Main
         boResetDestination = True
 
         Me.Width = intReducedWidth
-        strTestDrive = System.IO.Path.GetPathRoot(cboSource.Text)
 
         If My.Computer.FileSystem.DirectoryExists(cboSource.Text) = False Then
             strMsg = "Your requested source folder: " & cboSource.Text & " doesn't exist." & vbCrLf & _
@@ -50,6 +49,7 @@ Partial Public Class Main
             End If
         End If
 
+        strTestDrive = System.IO.Path.GetPathRoot(cboSource.Text)
         TestDrive = My.Computer.FileSystem.GetDriveInfo(strTestDrive)
 
         ' Files on a CD or DVD source can't be moved or deleted. So the run copies, deletions are

@@ -81,6 +81,7 @@ Partial Public Class Main
                                        "Click 'Yes' to continue, ingnoring this error, else click 'No'"
                             Dim errResult As DialogResult = MessageBox.Show(ErrMsg, "Unknown command line option", MessageBoxButtons.YesNo)
                             If errResult <> DialogResult.Yes Then
+                                Close()
                                 Exit Sub
                             End If
                         End If

@@ -162,8 +162,8 @@ Partial Public Class Main
     End Sub
 
     Private Sub LoadOptions()
-        ' On first run only the defaults are written and saved. The shared option fields are
-        ' filled from My.Settings on a later call, such as after the Options dialog.
+        ' On the first run the defaults are written and saved; then, on every call, the shared
+        ' option fields are filled from My.Settings.
         If My.Settings.optFirstRun Then
             My.Settings.optExact = "Delete to Recycle Bin"
             My.Settings.optInvalid = "Move to Invalid Files"
@@ -179,26 +179,25 @@ Partial Public Class Main
             My.Settings.strSound = ""
             My.Settings.Save()
             DoFirstRun()
-        Else
-
-            strDeleteDuplicates = My.Settings.optExact
-
-            strDeleteInvalid = My.Settings.optInvalid
-            If boolDebugLog Then PrintLine(intDebugLog, String.Format("DeleteInvalid = {0}", strDeleteInvalid))
-
-            optSubdirectories = My.Settings.optSubdirectories
-            If boolDebugLog Then PrintLine(intDebugLog, String.Format("Subdirectories = {0}", optSubdirectories))
-            optDupe = My.Settings.optDupe
-            optMove = My.Settings.optMove
-            COPY = Not optMove
-            optUseAssumptions = My.Settings.optAssumption
-            optOverrideReality = My.Settings.optOverrideReality
-            optlogfiles = My.Settings.optLogFiles
-            strlogfiles = IIf(optlogfiles, My.Settings.strLogFiles, "").ToString
-            optlink = My.Settings.optLink
-            optsound = My.Settings.optSound
-            strsound = My.Settings.strSound
         End If
+
+        strDeleteDuplicates = My.Settings.optExact
+
+        strDeleteInvalid = My.Settings.optInvalid
+        If boolDebugLog Then PrintLine(intDebugLog, String.Format("DeleteInvalid = {0}", strDeleteInvalid))
+
+        optSubdirectories = My.Settings.optSubdirectories
+        If boolDebugLog Then PrintLine(intDebugLog, String.Format("Subdirectories = {0}", optSubdirectories))
+        optDupe = My.Settings.optDupe
+        optMove = My.Settings.optMove
+        COPY = Not optMove
+        optUseAssumptions = My.Settings.optAssumption
+        optOverrideReality = My.Settings.optOverrideReality
+        optlogfiles = My.Settings.optLogFiles
+        strlogfiles = IIf(optlogfiles, My.Settings.strLogFiles, "").ToString
+        optlink = My.Settings.optLink
+        optsound = My.Settings.optSound
+        strsound = My.Settings.strSound
     End Sub
 
     Private Sub OptionsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsToolStripMenuItem.Click

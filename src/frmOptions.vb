@@ -3,8 +3,10 @@ Public Class frmOptions
 
     Private Sub btnOptSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOptSave.Click
         ' The bound controls write into My.Settings as the user edits, so this only persists
-        ' values already stored in memory.
+        ' values already stored in memory. The sound path also goes to the registry, where Load
+        ' reads it.
         My.Settings.Save()
+        SaveSetting(My.Application.Info.Title, "Settings", "strSound", tbSound.Text)
         Me.Close()
     End Sub
     Private Sub frmOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

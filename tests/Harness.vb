@@ -10,8 +10,11 @@ Friend Class Session
     Public ReadOnly Form As Main
     ''' <summary>Caption and text of each dialog answered, in order.</summary>
     Public ReadOnly Dialogs As New List(Of String)
-    ''' <summary>Acts on an open dialog; by default its first button is clicked.</summary>
-    Public Answer As Action(Of Form) = Sub(dialog) ClickButton(dialog, Nothing)
+    ''' <summary>
+    ''' Acts on an open dialog; by default the button named by FONTORG3_ANSWER (see
+    ''' CommandLine.Start), else its first button, is clicked.
+    ''' </summary>
+    Public Answer As Action(Of Form) = Sub(dialog) ClickButton(dialog, Environment.GetEnvironmentVariable("FONTORG3_ANSWER"))
     Private WithEvents Watch As New Timer With {.Interval = 20}
 
     ''' <summary>
@@ -90,15 +93,17 @@ End Class
 
 ''' <summary>
 ''' Starts the program again with these command-line arguments (this test program in its child
-''' role, see Program) past the first run, and returns what it printed.
+''' role, see Program) past the first run, answering each dialog with the button named, or its
+''' first button when that is Nothing, and returns what it printed.
 ''' </summary>
 Friend Module CommandLine
-    Public Function Start(ByVal ParamArray args As String()) As String
+    Public Function Start(ByVal answer As String, ByVal ParamArray args As String()) As String
         Global.FontOrg3.My.MySettings.Default.Reset()
         Global.FontOrg3.My.MySettings.Default.optFirstRun = False
         Global.FontOrg3.My.MySettings.Default.Save()
         Dim info As New ProcessStartInfo("mono", String.Join(" ", {Reflection.Assembly.GetEntryAssembly().Location}.Concat(args).Select(Function(a) """" & a & """"))) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         info.EnvironmentVariables("FONTORG3_CHILD") = "1"
+        If answer IsNot Nothing Then info.EnvironmentVariables("FONTORG3_ANSWER") = answer
         Dim child As Process = Process.Start(info)
         Dim printed As String = child.StandardOutput.ReadToEnd()
         child.WaitForExit()

@@ -43,7 +43,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub ResetFormClearsSourceDestinationBoxesAndLevels()
+    Public Sub ResetFormClearsSourceDestinationBoxesAndLevelsAndAStartThenAsksForASource()
         Using s As New Session()
             s.Prepare("/fonts", "/sorted", "Font Type", "Foundry")
             s.Form.btnReset.PerformClick()
@@ -52,6 +52,9 @@ Public Class JobTests
             Assert.False(s.Form.cbTTF.Checked Or s.Form.cbOTF.Checked Or s.Form.cbRaster.Checked Or s.Form.cbType1.Checked)
             Assert.Equal("", s.Form.cboLevel1.Text & s.Form.cboLevel2.Text)
             Assert.False(s.Form.cboLevel1.Enabled Or s.Form.cboLevel2.Enabled)
+
+            s.Form.btnStart.PerformClick()
+            Assert.StartsWith("Non-existent folder: Your requested source folder:  doesn't exist.", s.Dialogs.Single())
         End Using
     End Sub
 
@@ -111,15 +114,18 @@ Public Class JobTests
         Try
             Using s As New Session()
                 s.Answer = Sub(dialog) Session.ClickButton(dialog, "Yes")
-                s.Form.ConvertFoundryFileToolStripMenuItem.PerformClick()
-                Dim reversed As String() = File.ReadAllLines(designers)
-                Assert.Equal("# reversed", reversed(0))
-                Assert.Contains("hermann zapf" & vbTab & "Zapf, Hermann", reversed)
-                Assert.Equal(original, File.ReadAllText(Path.ChangeExtension(designers, ".old")))
+                ' Each restore brings the original back, however often it is done.
+                For round As Integer = 1 To 2
+                    s.Form.ConvertFoundryFileToolStripMenuItem.PerformClick()
+                    Dim reversed As String() = File.ReadAllLines(designers)
+                    Assert.Equal("# reversed", reversed(0))
+                    Assert.Contains("hermann zapf" & vbTab & "Zapf, Hermann", reversed)
+                    Assert.Equal(original, File.ReadAllText(Path.ChangeExtension(designers, ".old")))
 
-                s.Form.ConvertFoundryFileToolStripMenuItem.PerformClick()
-                Assert.StartsWith("File Error: This is already a reversed file.", s.Dialogs.Last())
-                Assert.Equal(original, File.ReadAllText(designers))
+                    s.Form.ConvertFoundryFileToolStripMenuItem.PerformClick()
+                    Assert.StartsWith("File Error: This is already a reversed file.", s.Dialogs.Last())
+                    Assert.Equal(original, File.ReadAllText(designers))
+                Next
             End Using
         Finally
             File.WriteAllText(designers, original)
@@ -153,18 +159,48 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub ClearRegistryDeletesTheSettingsAndEmptiesTheHistories()
-        SaveSetting(Title, "Settings", "strSound", "chimes.wav")
+    Public Sub ClearRegistryDeletesTheSettingsAndEmptiesTheHistoriesForGood()
         Using s As New Session(Sub(m)
                                    m.mruSource = "/fonts;" : m.mruDestination = "/sorted;"
+                                   m.Save()
                                End Sub)
+            s.Answer = Sub(dialog)
+                           CType(dialog, frmOptions).tbSound.Text = "chimes.wav"
+                           Session.ClickButton(dialog, "Save")
+                       End Sub
+            s.Form.OptionsToolStripMenuItem.PerformClick()
+            Assert.Equal("chimes.wav", GetSetting(Title, "Settings", "strSound"))
             Assert.Equal(1, s.Form.cboSource.Items.Count)
+            s.Answer = Sub(dialog) Session.ClickButton(dialog, Nothing)
             s.Form.ClearRegistryToolStripMenuItem.PerformClick()
-            Assert.StartsWith("Done!: All default entries have been deleted.", s.Dialogs.Single())
+            Assert.StartsWith("Done!: All default entries have been deleted.", s.Dialogs.Last())
+            Assert.Empty(s.Form.cboSource.Items)
+            Assert.Empty(s.Form.cboDestination.Items)
+            s.Form.ExitToolStripMenuItem.PerformClick()
+        End Using
+        Assert.Equal("", GetSetting(Title, "Settings", "strSound"))
+        Using s As New Session(restart:=True)
             Assert.Empty(s.Form.cboSource.Items)
             Assert.Empty(s.Form.cboDestination.Items)
         End Using
-        Assert.Equal("", GetSetting(Title, "Settings", "strSound"))
+    End Sub
+
+    <Fact>
+    Public Sub OptionsSaveKeepsTheSoundPathWhenOptionsIsOpenedAndSavedAgain()
+        Dim sound As String = New Folder().Item("done.wav")
+        Dim opened As Integer = 0, shown As String = ""
+        Using s As New Session(Sub(m) m.Save())
+            s.Answer = Sub(dialog)
+                           opened += 1
+                           If opened = 1 Then CType(dialog, frmOptions).tbSound.Text = sound Else shown = CType(dialog, frmOptions).tbSound.Text
+                           Session.ClickButton(dialog, "Save")
+                       End Sub
+            s.Form.OptionsToolStripMenuItem.PerformClick()
+            s.Form.OptionsToolStripMenuItem.PerformClick()
+        End Using
+        Assert.Equal(sound, shown)
+        Global.FontOrg3.My.MySettings.Default.Reload()
+        Assert.Equal(sound, Global.FontOrg3.My.MySettings.Default.strSound)
     End Sub
 
     <Fact>

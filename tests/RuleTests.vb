@@ -95,13 +95,19 @@ Public Class RuleTests
             s.Form.btnStart.PerformClick()
             source.Add("DejaVuSerif.ttf", DejaVuSerif)
             s.Form.btnStart.PerformClick()
+            Dim log As String = File.ReadAllText(dest.Item("FontOrg.log"))
+            Dim last As String = log.Substring(log.LastIndexOf("Process begun"))
+            Assert.Contains("Font files selected            1", last)
+            Assert.Contains("TTF Files Moved/Copied        1", last)
+            ' Temp.log's lines (path, vendor ID, notices) stay out of FontOrg.log.
+            Assert.DoesNotContain("PfEd", log)
+
+            ' A run cancelled before its file list is built selected nothing.
+            AddHandler s.Form.tsStatus.TextChanged, Sub() If s.Form.tsStatus.Text.StartsWith("Please be patient") Then s.Form.btnClose.PerformClick()
+            s.Form.btnStart.PerformClick()
         End Using
-        Dim log As String = File.ReadAllText(dest.Item("FontOrg.log"))
-        Dim last As String = log.Substring(log.LastIndexOf("Process begun"))
-        Assert.Contains("Font files selected            1", last)
-        Assert.Contains("TTF Files Moved/Copied        1", last)
-        ' Temp.log's lines (path, vendor ID, notices) stay out of FontOrg.log.
-        Assert.DoesNotContain("PfEd", log)
+        Dim cancelled As String = File.ReadAllText(dest.Item("FontOrg.log"))
+        Assert.Contains("Font files selected            0", cancelled.Substring(cancelled.LastIndexOf("Process begun")))
     End Sub
 
     <Fact>

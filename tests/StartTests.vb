@@ -1,19 +1,24 @@
 ''' <summary>Job 1, starting, and job 15, Help > About.</summary>
 Public Class StartTests
     <Fact>
-    Public Sub FirstStartShowsAndSavesTheDefaultsAndLoadsTheDataFiles()
+    Public Sub FirstStartShowsSavesAndFollowsTheDefaultsAndLoadsTheDataFiles()
         Dim source As New Folder(), dest As New Folder()
+        source.Add("sub/DejaVuSans.ttf", DejaVu)
+        File.WriteAllText(source.Item("junk.ttf"), "this is not a font")
         Using s As New Session(firstRun:=True)
             Assert.Equal("Font Organizer v3", s.Form.Text)
             Assert.StartsWith("First Run: This appears to be the first time", s.Dialogs.Single())
             Assert.False(Global.FontOrg3.My.MySettings.Default.optFirstRun)
             Assert.Equal("Delete to Recycle Bin", Global.FontOrg3.My.MySettings.Default.optExact)
 
-            s.Form.cboSource.Text = source.Path
-            s.Form.cboDestination.Text = dest.Path
-            s.Form.cbTTF.Checked = True
+            s.Prepare(source.Path, dest.Path, "Font Type")
             s.Form.btnStart.PerformClick()
         End Using
+        ' The first session follows the defaults it has just set: subfolders, invalid files moved,
+        ' duplicate check.
+        Assert.True(File.Exists(dest.Item("TTF Library/DejaVuSans.ttf")))
+        Assert.True(File.Exists(dest.Item("_Invalid/junk.ttf")))
+        Assert.True(File.Exists(dest.Item("FontOrg.dat")))
         ' The counts are the last row index of foundries.txt and designers.txt as loaded.
         Dim log As String = File.ReadAllText(dest.Item("FontOrg.log"))
         Assert.Contains("Foundries:      6", log)
