@@ -204,11 +204,30 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub HelpContentsWithoutTheHelpFileSaysItIsMissing()
-        Using s As New Session()
-            s.Form.HelpContentsToolStripMenuItem.PerformClick()
-            Assert.StartsWith("Font Org Help File Error: The help file, " & Application.StartupPath & "\FontOrg.chm, is missing.", s.Dialogs.Single())
-        End Using
+    Public Sub HelpContentsOpensTheHelpFileInTheViewerOrSaysItIsMissing()
+        Dim helpfile As String = Path.Combine(Application.StartupPath, "FontOrg.chm")
+        ' The viewer that Mono starts (MONO_HELP_VIEWER) here records what it was given.
+        Dim viewer As New Folder()
+        File.WriteAllText(viewer.Item("viewer"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & viewer.Item("opened") & """" & vbLf)
+        Process.Start("chmod", "+x """ & viewer.Item("viewer") & """").WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer.Item("viewer"))
+        Try
+            Using s As New Session()
+                s.Form.HelpContentsToolStripMenuItem.PerformClick()
+                Dim waited As Stopwatch = Stopwatch.StartNew()
+                While Not File.Exists(viewer.Item("opened")) AndAlso waited.ElapsedMilliseconds < 10000
+                    Threading.Thread.Sleep(50)
+                End While
+                Assert.Equal(helpfile, File.ReadAllText(viewer.Item("opened")).Trim())
+
+                File.Move(helpfile, helpfile & ".away")
+                s.Form.HelpContentsToolStripMenuItem.PerformClick()
+                Assert.StartsWith("Font Org Help File Error: The help file, " & Application.StartupPath & "\FontOrg.chm, is missing.", s.Dialogs.Single())
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
+            If File.Exists(helpfile & ".away") Then File.Move(helpfile & ".away", helpfile)
+        End Try
     End Sub
 
     <Fact>
