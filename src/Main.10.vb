@@ -34,7 +34,9 @@ Partial Public Class Main
         End If
 
         If My.Computer.FileSystem.DirectoryExists(destdir) Then
-            For Each i In Directory.GetDirectories(destdir)
+            ' The first call of a scan, with the counters still at zero, takes the top folder
+            ' itself first, so the files directly in it are hashed too.
+            For Each i In If(intDir = 0, {destdir}, New String() {}).Concat(Directory.GetDirectories(destdir))
                 intDir += 1
                 tsStatus.Text = "Scanning Destination: " & i
                 ' DoEvents lets the form repaint and handle the click that sets optCancel while
@@ -69,7 +71,7 @@ Partial Public Class Main
                 If optCancel Then Exit Sub
                 ' The subdirectory is searched only after its own files are hashed. That way,
                 ' files in higher folders get into DestDict first and are kept as the originals.
-                HashDest(i)
+                If i <> destdir Then HashDest(i)
             Next i
         End If ' DirectoryExists
     End Sub

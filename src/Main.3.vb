@@ -163,6 +163,8 @@ Partial Public Class Main
 
     Private Sub cboLevel3_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboLevel3.SelectionChangeCommitted
         cboLevel4.Enabled = True
+        ' A new level-3 choice clears the stored level-4 type, as its box is cleared.
+        strSelectedType(4) = ""
         strSelectedType(3) = cboLevel3.SelectedItem.ToString
         Select Case cboLevel3.SelectedItem.ToString
             Case NONE
@@ -269,8 +271,9 @@ Partial Public Class Main
                 While Not .EndOfData
                     Try
                         currentRow = .ReadFields()
-                        ' Lines starting with # are copied without reversing.
-                        If Strings.Left(currentRow(0), 1) = "#" Then
+                        ' Lines starting with # and lines with no name field are copied without
+                        ' reversing.
+                        If Strings.Left(currentRow(0), 1) = "#" Or currentRow.Length = 1 Then
                             PrintLine(r0, currentRow)
                         Else
                             ' Only field 1 passes through ReverseName. Fields 0 and 2 are copied

@@ -50,12 +50,13 @@ Partial Public Class Main
         End If
 
         strTestDrive = System.IO.Path.GetPathRoot(cboSource.Text)
-        TestDrive = My.Computer.FileSystem.GetDriveInfo(strTestDrive)
+        ' A network share (\\server\share) has no drive to look up and is not a CD or DVD.
+        TestDrive = If(strTestDrive.StartsWith("\\"), Nothing, My.Computer.FileSystem.GetDriveInfo(strTestDrive))
 
         ' Files on a CD or DVD source can't be moved or deleted. So the run copies, deletions are
         ' left alone, and the log goes to the startup folder when no log folder is set.
-        If TestDrive.DriveType = IO.DriveType.CDRom Then
-            If strlogfiles = "" Or (strDeleteInvalid <> "") Or (strDeleteDuplicates <> "") Then
+        If TestDrive IsNot Nothing AndAlso TestDrive.DriveType = IO.DriveType.CDRom Then
+            If COPY = False Or strlogfiles = "" Or (strDeleteInvalid <> "") Or (strDeleteDuplicates <> "") Then
                 strMsg = "Your source drive appears to be a CD or DVD." & vbCrLf & _
                         "The following have been reset TEMPORARILY as noted:" & vbCrLf & _
                         IIf(COPY = True, "", vbTab & "MOVE has been changed to COPY" & vbCrLf).ToString & _
@@ -65,7 +66,11 @@ Partial Public Class Main
                         "Expect processing from CD or DVD to take considerably longer than normal." & vbCrLf & vbCrLf & _
                         "Continue?"
                 strResponse = MessageBox.Show(strMsg, "CD-ROM?", MessageBoxButtons.YesNo)
-                If strResponse = DialogResult.No Then Return
+                If strResponse = DialogResult.No Then
+                    btnStart.Text = "Start"
+                    btnClose.Text = "Exit"
+                    Return
+                End If
 
                 ' These override the shared settings fields for the rest of this run.
                 If COPY = False Then COPY = True
@@ -202,12 +207,12 @@ Partial Public Class Main
         If optDupe Then
             strser = strDest & "FontOrg.dat"
             If System.IO.File.Exists(strser) Then
-                dDest = System.IO.Directory.GetLastAccessTime(strDest)
+                dDest = System.IO.Directory.GetLastWriteTime(strDest)
                 dSer = System.IO.Directory.GetLastWriteTime(strser)
 
-                ' The saved hash table is reused only when the destination folder's last access
-                ' time is no later than FontOrg.dat's last write time. Otherwise the destination
-                ' is hashed again from disk.
+                ' The saved hash table is reused only when the destination folder's last write
+                ' time is no later than FontOrg.dat's last write time. Otherwise, or when the
+                ' table can't be read, the destination is hashed again from disk.
                 If dDest <= dSer Then
                     Try
                         tsStatus.Text = "Please be patient, loading hash table"
@@ -217,6 +222,7 @@ Partial Public Class Main
                         Application.DoEvents()
 
                     Catch ex As Exception
+                        HashDest(strDest)
                     End Try
 
                 Else
@@ -269,6 +275,9 @@ Partial Public Class Main
                     strOldPath = System.IO.Path.GetDirectoryName(sfile)
                     PrintLine(intFOLog, "Processing Folder: " & strOldPath)
                 End If
+
+                ' Each font starts with no vendor ID or PANOSE; only its own OS/2 table sets them.
+                strVendID = "    " : ReDim intPanose(UBound(intPanose))
 
                 ' The checkbox is tested again for each extension. OTF, TTF and TTC files all go
                 ' through ProcessTTF.
@@ -508,10 +517,11 @@ Partial Public Class Main
 
         If Name Is Nothing Then Return unKnown
 
-        ' Names over 64 characters are cut back to the text before the first space.
+        ' Names over 64 characters are cut back to the text before the first space; a name with
+        ' no space is kept whole.
         If Name.Length > 64 Then
             Q = InStr(Name, " ")
-            Name = Strings.Left(Name, Q - 1)
+            If Q > 0 Then Name = Strings.Left(Name, Q - 1)
         End If
 
         Dim strTemp As String = New String(Path.GetInvalidFileNameChars)

@@ -182,17 +182,18 @@ Partial Public Class Main
             Case "Delete directly"
                 Try
                     FileIO.FileSystem.DeleteFile(foundfile, UIOption.OnlyErrorDialogs, RecycleOption.DeletePermanently)
+                    ' Only a deleted file is counted, and only its companions follow it.
+                    intDuplicateDeleted += 1
+                    If ext = ".pfb" Then
+                        DeleteType1(foundfile, "Directly")
+                    End If
                 Catch ex As Exception
                     ' The result markers are written without a line break, so a failure is logged
                     ' as " NOT *DELETED*" on the file's log line.
                     Print(intFOLog, " NOT")
                 Finally
                     Print(intFOLog, " *DELETED*")
-                    intDuplicateDeleted += 1
                 End Try
-                If ext = ".pfb" Then
-                    DeleteType1(foundfile, "Directly")
-                End If
         End Select
 
     End Sub
@@ -425,7 +426,7 @@ Partial Public Class Main
                 End Try
                 If boolDebugLog Then
                     PrintLine(intDebugLog, String.Format("Assumption {0}  {1}  {2}", _
-                    intRowsReallyProcessed, currentRow(0), currentRow(1)))
+                    intRowsReallyProcessed, currentRow(0), If(currentRow.Length > 1, currentRow(1), "")))
                 End If
             End While
         End Using
@@ -509,7 +510,9 @@ Partial Public Class Main
         End If
 
         Dim currentRow As String()
-        currentRow = Nothing
+        ' Starts with two empty fields so the debug line below has something to print when the
+        ' first line read is malformed.
+        currentRow = New String() {"", ""}
 
         Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser( _
             Application.StartupPath & "\designers.txt", _

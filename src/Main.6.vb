@@ -39,7 +39,7 @@ Partial Public Class Main
                     strFields(0) & "is not valid and will be skipped.")
                 End Try
                 If boolDebugLog Then
-                    PrintLine(intDebugLog, String.Format("Foundry {0}  {1}  {2}", TotalLineCount, strFields(0), strFields(1)))
+                    PrintLine(intDebugLog, String.Format("Foundry {0}  {1}  {2}", TotalLineCount, strFields(0), If(strFields.Length > 1, strFields(1), "")))
                 End If
             End While
         End Using
@@ -146,8 +146,10 @@ Partial Public Class Main
                     If Strings.Left(strFields(0), 1) = "#" Then Continue While
                     If Len(strFields(0)) = 0 Then Continue While
 
+                    ' Each vendor data line needs at least two tab-separated fields; others are
+                    ' skipped.
+                    If strFields.Length < 2 Then Continue While
                     arVendor(LineCount, 0) = strFields(0).ToLower
-                    ' Each vendor data line needs at least two tab-separated fields.
                     arVendor(LineCount, 1) = strFields(1)
                     If strFields.Length = 3 Then arVendor(LineCount, 2) = strFields(2)
                     LineCount += 1

@@ -91,6 +91,11 @@ Partial Public Class Main
             ' The resource table offset is relative to the NE header, and RetVal is already the
             ' 1-based position of that header, so the sum is also 1-based.
             RetVal = RetVal + objNEHeader.offsetResourceTbl
+            If RetVal > LOF(fnum) Then
+                FileClose(fnum)    'close open font file
+                Call HandleOneInvalidFile("Pointer to resource table beyond eof", foundfile)
+                GoTo L0
+            End If
             FileGet(fnum, e, RetVal)
             If e < 10 Then ' verify shift count is within range per MS KB article Q65122
                 ' The first word of the resource table is a shift count, turned here into a unit
@@ -186,7 +191,7 @@ Partial Public Class Main
                 strFoundry = SearchFoundry(strNonRes01)
             End If
             If strDesigner = "" Then
-                strDesigner = SearchDesigner(strDesigner)
+                strDesigner = SearchDesigner(strDescription)
             End If
             If strDesigner = "" Then
                 strDesigner = SearchDesigner(strFriendlyName)
@@ -223,7 +228,7 @@ Partial Public Class Main
                     PrintLine(intUnkLog, Trim(strFileOldName) & Trim(strFileExtension) & vbTab & strFriendlyName)
                 End If
                 If strFileOldName.ToString.Length < 1 Then
-                    PrintLine(intFOLog, "Invalid filename {0}", strFileOldName.ToString)
+                    PrintLine(intFOLog, String.Format("Invalid filename {0}", strFileOldName.ToString))
                 Else
                     strDestinationDirectory = CreateNewDirectory(strFileExtension, strFileOldName.ToString, strFoundry, strDesigner, strPostScriptName)
                     ' Load & install the font before copying it
@@ -315,7 +320,7 @@ L0:     'goto point for errors
                     End If
                 ElseIf InStr(strTextLineIn, "\uniqueid") > 0 Then
                     strUniqueID = strTextLineIn.Substring(11, 7).Trim()
-                    For intI = 0 To Len(strUniqueID)
+                    For intI = 0 To Len(strUniqueID) - 1
                         intPanose(intI) = CInt(strUniqueID.Substring(intI, 1))
                     Next intI
                 End If
@@ -325,9 +330,9 @@ L0:     'goto point for errors
             ' Reading stops at the end of the clear-text dictionary, and nothing after it is
             ' scanned.
             If InStr(strTextLineIn, "currentdict end") > 0 Then Exit Do
-            ' This skips the encoding vector, up to the next line that starts with "/" or the end
-            ' of the file.
-            If VB.Left(strTextLineIn, 9) = "/encoding" Then
+            ' This skips an encoding vector of more than one line, up to the next line that starts
+            ' with "/" or the end of the file. A one-line entry ends with "def" and is not skipped.
+            If VB.Left(strTextLineIn, 9) = "/encoding" And InStr(strTextLineIn, " def") = 0 Then
                 Do
                     strTextLineIn = inFile.ReadLine()
                 Loop Until VB.Left(strTextLineIn, 1) = "/" Or strTextLineIn Is Nothing
@@ -345,9 +350,9 @@ L0:     'goto point for errors
         ' Type 1 fonts are installed as a metrics file and an outline file joined by "|". The call
         ' returns 0 on failure, and the font is removed at once so the check leaves nothing
         ' loaded.
-        RetVal = AddFontResource(strDirectoryName & "\" & strFileOldName & ".pfm|" & foundfile)
+        RetVal = AddFontResource(strDirectoryName & "\" & strfileoldbase & ".pfm|" & foundfile)
         If RetVal > 0 Then
-            RemoveFontResource(strDirectoryName & "\" & strFileOldName & ".pfm|" & foundfile) ' successful; remove active resource
+            RemoveFontResource(strDirectoryName & "\" & strfileoldbase & ".pfm|" & foundfile) ' successful; remove active resource
         Else
             Print(intFOLog, "unable to install")
             strDestinationDirectory = "\_invalid\"
@@ -411,11 +416,13 @@ L0:     'goto point for errors
                     ' Each companion file placed is counted separately.
                     intT1Moved = intT1Moved + 1
                 Else ' file exists; find open name
-                    ' The suffix runs "[A]", "[B]" and so on and is never reset for this font.
-                    ' Once chosen, strFileOldName keeps it for the remaining companions and
-                    ' extras, so they share one name.
-                    strFileOldName = strfileoldbase & "[" & Chr(intSeek) & "]"
-                    intSeek = intSeek + 1
+                    ' The suffix runs "[A]", "[B]" and so on, up to the first name not taken,
+                    ' and is never reset for this font. Once chosen, strFileOldName keeps it for
+                    ' the remaining companions and extras, so they share one name.
+                    Do
+                        strFileOldName = strfileoldbase & "[" & Chr(intSeek) & "]"
+                        intSeek = intSeek + 1
+                    Loop While File.Exists(cboDestination.Text & strDestinationDirectory & strFileOldName & myExts(intI))
                     Do
                         If Not File.Exists(cboDestination.Text & strDestinationDirectory & strFileOldName & myExts(intI)) Then
                             If boolContinue Then

@@ -231,7 +231,13 @@ HeaderRead:
                     ' Space(strLength) sizes the read to the record's byte length. The text offset
                     ' is relative to the name table start plus its storage offset.
                     strTemp = Space(strLength)
-                    FileGet(iFontFile, strTemp, 1 + iNameOffset + iStorageStart + iOffset)
+                    Try
+                        FileGet(iFontFile, strTemp, 1 + iNameOffset + iStorageStart + iOffset)
+                    Catch
+                        FileClose(iFontFile)
+                        HandleOneInvalidFile("Attempt to read beyond EOF while reading name text", foundfile)
+                        GoTo Done
+                    End Try
                     ' so strTemp has the length of characters we read
                     If strTemp.Length <> 0 Then
                         If boolAscLog Then
@@ -390,7 +396,7 @@ HeaderRead:
             addToArray(Ext, name, strFontCopyRight, strFontDesigner, strFontFamily, strPath, name)
         Else
             If name.ToString.Length < 1 Then
-                PrintLine(intFOLog, "Invalid filename {0}", name.ToString)
+                PrintLine(intFOLog, String.Format("Invalid filename {0}", name.ToString))
                 GoTo Done
             End If
             strNewDirectory = CreateNewDirectory(Ext, name.ToString, strFontCopyRight, strFontDesigner, strFontFamily)
@@ -425,10 +431,10 @@ Done:
         strDest = strDestFileName.ToString
         strsourcePath = Path.GetDirectoryName(FoundFile)
         ii = 1
-        Dim strMovePath As String = cboDestination.Text & strNewDirectory & strDest & strDestExt
         ' A leading backslash is added so the folder paths built below join correctly to the
         ' destination root.
         If strNewDirectory.Substring(0, 1) <> "\" Then strNewDirectory = "\" & strNewDirectory
+        Dim strMovePath As String = cboDestination.Text & strNewDirectory & strDest & strDestExt
         If Not My.Computer.FileSystem.DirectoryExists(cboDestination.Text & strNewDirectory) Then
             My.Computer.FileSystem.CreateDirectory(cboDestination.Text & strNewDirectory)
         End If
@@ -475,9 +481,14 @@ Done:
                     intFonMoved += 1
                 End If
 
+            Catch ex As Exception When Not File.Exists(strMovePath)
+                ' A failure with the name still free, such as a read-only destination, is logged
+                ' and the file is left where it is.
+                Print(intFOLog, ex.Message)
+                Exit Sub
             Catch
-                ' Any failure, including a different file of the same name, retries with a
-                ' numbered name such as "Sans(1).ttf", then "Sans(2).ttf".
+                ' A different file of the same name retries with a numbered name such as
+                ' "Sans(1).ttf", then "Sans(2).ttf".
                 strDest = strDestFileName.ToString & "(" & ii & ")" ' if it already exists then make new name and loop back
                 ii += 1
                 strMovePath = cboDestination.Text & strNewDirectory & strDest & strDestExt

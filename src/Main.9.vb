@@ -455,7 +455,7 @@ Partial Public Class Main
 
                         If DestDict.ContainsKey(srchash) Then
                             'is full file path and name match a destination key value pair
-                            If DestDict.Item(srchash).ToString = srcfile Then
+                            If LCase(DestDict.Item(srchash).ToString) = LCase(srcfile) Then
                                 SourceDict.Add(srchash, srcfile)
                                 DestDict.Remove(srchash)
                             Else

@@ -124,7 +124,7 @@ Public Class frmOptions
         Dim OpenFileDialog1 As New System.Windows.Forms.OpenFileDialog()
 
         OpenFileDialog1.InitialDirectory = "c:\"
-        OpenFileDialog1.Filter = "FontRenamer.exe|FontRenamer.exe|All Executables (*.exe)|*.*|All files (*.*)|*.*"
+        OpenFileDialog1.Filter = "FontRenamer.exe|FontRenamer.exe|All Executables (*.exe)|*.exe|All files (*.*)|*.*"
         OpenFileDialog1.FilterIndex = 1
         OpenFileDialog1.RestoreDirectory = True
 

@@ -112,6 +112,25 @@ Friend Module CommandLine
     End Function
 End Module
 
+''' <summary>The program's data files, beside it.</summary>
+Friend Module DataFiles
+    ''' <summary>Runs the action with these lines added to the data files named, then puts them back.</summary>
+    Public Sub WithLines(ByVal lines As String, ByVal action As Action, ByVal ParamArray names As String())
+        Dim files As String() = names.Select(Function(n) Path.Combine(Application.StartupPath, n)).ToArray()
+        Dim kept As Byte()() = files.Select(Function(f) File.ReadAllBytes(f)).ToArray()
+        Try
+            For Each f As String In files
+                File.AppendAllText(f, vbLf & lines & vbLf)
+            Next
+            action()
+        Finally
+            For i As Integer = 0 To files.Length - 1
+                File.WriteAllBytes(files(i), kept(i))
+            Next
+        End Try
+    End Sub
+End Module
+
 ''' <summary>A fresh folder under the system's temporary folder, with helpers to fill it.</summary>
 Friend Class Folder
     Public ReadOnly Path As String = IO.Path.Combine(IO.Path.GetTempPath(), "fo3-" & Guid.NewGuid().ToString("N"))

@@ -110,6 +110,9 @@ Public Class JobTests
     <Fact>
     Public Sub ConvertDesignerFileReversesTheNamesAndRestoresTheOriginal()
         Dim designers As String = Path.Combine(Application.StartupPath, "designers.txt")
+        Dim given As String = File.ReadAllText(designers)
+        ' A line with no name field is copied as it is.
+        File.AppendAllText(designers, "onlyone" & vbLf)
         Dim original As String = File.ReadAllText(designers)
         Try
             Using s As New Session()
@@ -120,6 +123,7 @@ Public Class JobTests
                     Dim reversed As String() = File.ReadAllLines(designers)
                     Assert.Equal("# reversed", reversed(0))
                     Assert.Contains("hermann zapf" & vbTab & "Zapf, Hermann", reversed)
+                    Assert.Contains("onlyone", reversed)
                     Assert.Equal(original, File.ReadAllText(Path.ChangeExtension(designers, ".old")))
 
                     s.Form.ConvertFoundryFileToolStripMenuItem.PerformClick()
@@ -128,7 +132,7 @@ Public Class JobTests
                 Next
             End Using
         Finally
-            File.WriteAllText(designers, original)
+            File.WriteAllText(designers, given)
             For Each left As String In {"newdesigners.old", "newdesigners.txt", "designers.old"}
                 File.Delete(Path.Combine(Application.StartupPath, left))
             Next

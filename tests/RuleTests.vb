@@ -81,6 +81,30 @@ Public Class RuleTests
         File.WriteAllBytes(source.Item("Odd.ttf"), WithPanose(16, 12))
         Run(Nothing, source, dest, "Pan Serif", "Pan Weight")
         Assert.True(File.Exists(dest.Item("NO_FIT/NO_FIT/Odd.ttf")))
+        ' A raster font has no PANOSE of its own, whatever font went before it.
+        source.Add("sserife.fon", Raster)
+        Run(Nothing, source, dest, "Pan Serif", "Pan Weight")
+        Assert.True(File.Exists(dest.Item("ANY/ANY/sserife.fon")))
+    End Sub
+
+    <Fact>
+    Public Sub ChangingALevelDropsTheLevelsBelowIt()
+        Dim source As New Folder(), dest As New Folder()
+        source.Add("DejaVuSans.ttf", DejaVu)
+        Using s As New Session()
+            s.Prepare(source.Path, dest.Path, "Font Type", "Foundry", "Family", "Designer")
+            Session.Choose(s.Form.cboLevel3, "[None]")
+            s.Form.btnStart.PerformClick()
+        End Using
+        Assert.True(File.Exists(dest.Item("TTF Library/DejaVu/DejaVuSans.ttf")))
+    End Sub
+
+    <Fact>
+    Public Sub ARasterFontsDesignerIsFoundInItsDescription()
+        Dim source As New Folder(), dest As New Folder()
+        source.Add("sserife.fon", Raster)
+        DataFiles.WithLines("vga res" & vbTab & "VGA Designer", Sub() Run(Nothing, source, dest, "Designer"), "designers.txt")
+        Assert.True(File.Exists(dest.Item("VGA Designer/sserife.fon")))
     End Sub
 
     <Fact>

@@ -35,18 +35,51 @@ Public Class SortTests
     <Fact>
     Public Sub DuplicatesAreDeletedAndTheHashTableIsReusedOnTheNextRun()
         Dim source As Folder = SourceTree(), dest As New Folder()
+        ' A font directly in the destination's top folder is an original too.
+        dest.Add("Root.ttf", DejaVuSerif)
+        source.Add("Serif.ttf", DejaVuSerif)
         Using s As New Session(Sub(m)
                                    m.optSubdirectories = True : m.optDupe = True : m.optExact = "Delete directly"
                                End Sub)
             s.Prepare(source.Path, dest.Path, "Font Type")
             s.Form.btnStart.PerformClick()
             Assert.False(File.Exists(source.Item("sub/copy.ttf")))
-            Assert.Contains("copy.ttf is a hashed duplicate of " & source.Item("DejaVuSans.ttf") & " *DELETED*", File.ReadAllText(dest.Item("FontOrg.log")))
+            Assert.False(File.Exists(source.Item("Serif.ttf")))
+            Dim log As String = File.ReadAllText(dest.Item("FontOrg.log"))
+            Assert.Contains("copy.ttf is a hashed duplicate of " & source.Item("DejaVuSans.ttf") & " *DELETED*", log)
+            Assert.Contains("Serif.ttf is a hashed duplicate of " & dest.Item("Root.ttf") & " *DELETED*", log)
             Assert.True(File.Exists(dest.Item("FontOrg.dat")))
 
             s.Form.btnStart.PerformClick()
             Assert.Equal("Hash Table Loaded", s.Form.DestinationStatus.Text)
+
+            ' A FontOrg.dat that can't be read has the destination hashed again.
+            File.WriteAllText(dest.Item("FontOrg.dat"), "not a hash table")
+            source.Add("Again.ttf", DejaVuSerif)
+            s.Form.btnStart.PerformClick()
+            Assert.Contains("Again.ttf is a hashed duplicate of " & dest.Item("Root.ttf") & " *DELETED*", File.ReadAllText(dest.Item("FontOrg.log")))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Type1FontsWithLongOrTakenNamesAreStillPlaced()
+        Dim source As New Folder(), dest As New Folder()
+        Dim longName As String = "NimbusRomanRegularWithAFileNameThatGoesOnPastSixtyFourCharactersLong"
+        For Each name As String In {"NimbusRoman", longName, "Nimbus " & longName}
+            source.Add(name & ".pfb", Type1 & ".t1")
+            source.Add(name & ".pfm", Type1 & ".afm")
+        Next
+        Using s As New Session(Sub(m) m.optMove = False)
+            s.Prepare(source.Path, dest.Path, "Font Type")
+            For copies As Integer = 1 To 3
+                s.Form.btnStart.PerformClick()
+            Next
+        End Using
+        ' Names over 64 characters, with a space or without, still install; the third copy of a
+        ' name takes the next free suffix.
+        Assert.True(File.Exists(dest.Item("Type 1 Library/" & longName & ".pfb")))
+        Assert.True(File.Exists(dest.Item("Type 1 Library/Nimbus " & longName & ".pfb")))
+        Assert.True(File.Exists(dest.Item("Type 1 Library/NimbusRoman[B].pfb")))
     End Sub
 
     <Fact>

@@ -40,6 +40,14 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub DataRowsWithOneFieldAreSkippedAlsoWithTheDebugLog()
+        Dim printed As String = ""
+        DataFiles.WithLines("onlyone", Sub() printed = CommandLine.Start(Nothing, "/2"), "vendors.txt", "assumptions.txt")
+        Assert.Contains("Line 8 beginning 'onlyone' is not valid and will be skipped.", printed)
+        Assert.Contains("Visible True", printed)
+    End Sub
+
+    <Fact>
     Public Sub HelpAboutShowsTitleVersionAndCopyright()
         Using s As New Session()
             Dim shown As String = ""
