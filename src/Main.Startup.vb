@@ -3,7 +3,7 @@ Imports Microsoft.VisualBasic.FileIO
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim i As Integer
         strArg = System.Environment.GetCommandLineArgs()

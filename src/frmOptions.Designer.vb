@@ -33,7 +33,7 @@ Partial Class frmOptions
         Me.btnSoundTest = New System.Windows.Forms.Button
         Me.cbRenamer = New System.Windows.Forms.CheckBox
         Me.tbRenamer = New System.Windows.Forms.TextBox
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.btnBrowseRenamer = New System.Windows.Forms.Button
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.cblink = New System.Windows.Forms.CheckBox
         Me.cbMoveFiles = New System.Windows.Forms.CheckBox
@@ -145,16 +145,16 @@ Partial Class frmOptions
         Me.tbRenamer.TabIndex = 20
         Me.ToolTip1.SetToolTip(Me.tbRenamer, "The Path to FontRenamer.exe")
         '
-        'Button1
+        'btnBrowseRenamer
         '
-        Me.Button1.Enabled = False
-        Me.Button1.Location = New System.Drawing.Point(454, 37)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(70, 20)
-        Me.Button1.TabIndex = 21
-        Me.Button1.Text = "Browse..."
-        Me.ToolTip1.SetToolTip(Me.Button1, "Browse to the location of FontRenamer")
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.btnBrowseRenamer.Enabled = False
+        Me.btnBrowseRenamer.Location = New System.Drawing.Point(454, 37)
+        Me.btnBrowseRenamer.Name = "btnBrowseRenamer"
+        Me.btnBrowseRenamer.Size = New System.Drawing.Size(70, 20)
+        Me.btnBrowseRenamer.TabIndex = 21
+        Me.btnBrowseRenamer.Text = "Browse..."
+        Me.ToolTip1.SetToolTip(Me.btnBrowseRenamer, "Browse to the location of FontRenamer")
+        Me.btnBrowseRenamer.UseVisualStyleBackColor = True
         '
         'cblink
         '
@@ -316,7 +316,7 @@ Partial Class frmOptions
         Me.Controls.Add(Me.cblink)
         Me.Controls.Add(Me.cbMoveFiles)
         Me.Controls.Add(Me.cbDupe)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnBrowseRenamer)
         Me.Controls.Add(Me.tbRenamer)
         Me.Controls.Add(Me.cbRenamer)
         Me.Controls.Add(Me.btnSoundTest)
@@ -370,7 +370,7 @@ Partial Class frmOptions
     Friend WithEvents btnSoundTest As System.Windows.Forms.Button
     Friend WithEvents cbRenamer As System.Windows.Forms.CheckBox
     Friend WithEvents tbRenamer As System.Windows.Forms.TextBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnBrowseRenamer As System.Windows.Forms.Button
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents cbDupe As System.Windows.Forms.CheckBox
     Friend WithEvents cbMoveFiles As System.Windows.Forms.CheckBox

@@ -120,7 +120,7 @@ Public Class frmOptions
         End Try
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnBrowseRenamer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseRenamer.Click
         Dim OpenFileDialog1 As New System.Windows.Forms.OpenFileDialog()
 
         OpenFileDialog1.InitialDirectory = "c:\"
