@@ -196,15 +196,15 @@ Partial Public Class Main
 
 	Private Function CompareFiles(file1 As String, file2 As string) As Boolean
 		'' create two basic byte array and bool
-		Dim objbyteArray As Byte()
-		Dim fibyteArray As Byte()
+		Dim arBytes1 As Byte()
+		Dim arBytes2 As Byte()
 		
 		'' read all the file
-		objbyteArray = My.Computer.FileSystem.ReadAllBytes(file1)
-		fibyteArray = My.Computer.FileSystem.ReadAllBytes(file2)
+		arBytes1 = My.Computer.FileSystem.ReadAllBytes(file1)
+		arBytes2 = My.Computer.FileSystem.ReadAllBytes(file2)
 		
 		'' compare it
-		Dim bln as Boolean = objbyteArray.SequenceEqual(fibyteArray)
+		Dim bln as Boolean = arBytes1.SequenceEqual(arBytes2)
 		return bln
 		
 	End Function
@@ -218,7 +218,7 @@ Partial Public Class Main
 		'                                           Family
         ' *****************************************************
 
-		Dim r0 As Integer = 0, msg As String, style As MsgBoxStyle
+		Dim fnum As Integer = 0, msg As String, style As MsgBoxStyle
         Dim response As MsgBoxResult
         msg = "A required file: Designers.txt is missing" & vbNewLine &
         "from " & Application.StartupPath & vbNewLine &
@@ -231,7 +231,7 @@ Partial Public Class Main
             Exit Sub
         End If
 
-        r0 = FreeFile()
+        fnum = FreeFile()
         Dim aLine As String
         Dim currentRow As String()
 		
@@ -239,10 +239,10 @@ Partial Public Class Main
         '     if designers already reversed, offer to
         '     reverse result again to get orig file
         ' ********************************************
-        FileOpen(r0, Application.StartupPath & "\Designers.txt", OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+        FileOpen(fnum, Application.StartupPath & "\Designers.txt", OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
         ' Only the first line is read; the file is closed again before the full parse.
-        aLine = LineInput(r0)
-		FileClose(r0)
+        aLine = LineInput(fnum)
+		FileClose(fnum)
 		
         If aLine = "# reversed" Then
             msg = "This is already a reversed file.  Shall I try to restore the original file?"
@@ -258,11 +258,11 @@ Partial Public Class Main
             Exit Sub
         End If
 
-        r0 = FreeFile()
-        FileOpen(r0, Application.StartupPath & "\newdesigners.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
+        fnum = FreeFile()
+        FileOpen(fnum, Application.StartupPath & "\newdesigners.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
         ' The marker goes on the first line because only the first line is checked to detect a
         ' reversed file.
-        PrintLine(r0, "# reversed")
+        PrintLine(fnum, "# reversed")
         Using aReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(Application.StartupPath & "\designers.txt", System.Text.Encoding.Default)
             With aReader
                 .TextFieldType = FieldType.Delimited
@@ -274,15 +274,15 @@ Partial Public Class Main
                         ' Lines starting with # and lines with no name field are copied without
                         ' reversing.
                         If Strings.Left(currentRow(0), 1) = "#" Or currentRow.Length = 1 Then
-                            PrintLine(r0, currentRow)
+                            PrintLine(fnum, currentRow)
                         Else
                             ' Only field 1 passes through ReverseName. Fields 0 and 2 are copied
                             ' unchanged, and rows without exactly three fields keep just the first
                             ' two.
                             If currentRow.Length = 3 Then
-                                PrintLine(r0, currentRow(0) & vbTab & ReverseName(currentRow(1)) & vbTab & currentRow(2))
+                                PrintLine(fnum, currentRow(0) & vbTab & ReverseName(currentRow(1)) & vbTab & currentRow(2))
                             Else
-                                PrintLine(r0, currentRow(0) & vbTab & ReverseName(currentRow(1)))
+                                PrintLine(fnum, currentRow(0) & vbTab & ReverseName(currentRow(1)))
                             End If
                         End If
                     Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
@@ -295,7 +295,7 @@ Partial Public Class Main
         End Using
 	
         ' The output must be closed before it is renamed below.
-        FileClose(r0)
+        FileClose(fnum)
         msg = "This might be obvious - do you wish me to implement the reversed file?"
         style = CType(MsgBoxStyle.YesNo, MsgBoxStyle)
         response = MsgBox(msg, style, "Use New File?")

@@ -15,7 +15,7 @@ Partial Public Class Main
         Dim strFileNewName As String
         strFileExtension = IO.Path.GetExtension(foundfile)
         strFileOldName = IO.Path.GetFileNameWithoutExtension(foundfile)
-        Dim trash = IO.Path.GetDirectoryName(foundfile)
+        Dim strDirectoryName As String = IO.Path.GetDirectoryName(foundfile)
         strFileNewName = strFileOldName
         Dim strFriendlyName As String = ""
         Dim strDesigner As String = ""
@@ -26,11 +26,11 @@ Partial Public Class Main
         Dim strTypeFace As String
         Dim strNonRes01 As String = ""
         Dim strNonRes02 As String
-        Dim intJ, intContinue, trash2 As Integer
+        Dim intTypeID, intContinue, intResourcePos As Integer
         Dim RetVal As Long
         Dim intAssumptionIndex As Integer
         Dim fnum As Integer
-        Dim e As Short
+        Dim shtAlignment As Short
         Dim objDOSHeader As DOSHeader
         Dim objNEHeader As NEHeader
         Dim objResTypeInfo As ResTypeInfo
@@ -96,19 +96,19 @@ Partial Public Class Main
                 Call HandleOneInvalidFile("Pointer to resource table beyond eof", foundfile)
                 GoTo L0
             End If
-            FileGet(fnum, e, RetVal)
-            If e < 10 Then ' verify shift count is within range per MS KB article Q65122
+            FileGet(fnum, shtAlignment, RetVal)
+            If shtAlignment < 10 Then ' verify shift count is within range per MS KB article Q65122
                 ' The first word of the resource table is a shift count, turned here into a unit
                 ' size. For example, shift 4 gives 16-byte units, and the largest accepted shift,
                 ' 9, gives 512, which still fits in a Short.
-                e = 2 ^ e
+                shtAlignment = 2 ^ shtAlignment
             Else
                 FileClose(fnum)    'close open font file
                 Call HandleOneInvalidFile("Invalid alignment shift", foundfile)
                 GoTo L0
             End If
             ' This steps past the shift word to the first type entry.
-            RetVal = RetVal + Len(e)
+            RetVal = RetVal + Len(shtAlignment)
 
             strTypeFace = ""
             strDescription = ""
@@ -142,24 +142,24 @@ Partial Public Class Main
                 ' With the high bit clear the type ID is a name offset, not a number. It is mapped
                 ' to 0 so that entry's resources are skipped.
                 If (objResTypeInfo.typeID And &H8000S) = 0 Then
-                    intJ = 0
+                    intTypeID = 0
                 Else
-                    intJ = objResTypeInfo.typeID And &H7FFFS
+                    intTypeID = objResTypeInfo.typeID And &H7FFFS
                 End If
-                If intJ = 8 Then ' font type 0x8008h
+                If intTypeID = 8 Then ' font type 0x8008h
                     ' access resource information structure
                     Dim i As Integer
                     For i = 1 To objResTypeInfo.resourceCount
                         FileGet(fnum, objResNameInfo, RetVal)
                         RetVal = RetVal + Len(objResNameInfo)
-                        trash2 = objResNameInfo.offset
-                        ' Resource offsets are counted in alignment units, so they are scaled by e
-                        ' and then made 1-based. For example, offset 32 with e = 16 gives byte
-                        ' 512, which is read at position 513.
-                        trash2 = trash2 * e + 1
-                        FileGet(fnum, objFNTHeader, trash2)
+                        intResourcePos = objResNameInfo.offset
+                        ' Resource offsets are counted in alignment units, so they are scaled by
+                        ' shtAlignment and then made 1-based. For example, offset 32 with
+                        ' shtAlignment = 16 gives byte 512, which is read at position 513.
+                        intResourcePos = intResourcePos * shtAlignment + 1
+                        FileGet(fnum, objFNTHeader, intResourcePos)
                         strNonRes02 = Space(128)
-                        FileGet(fnum, strNonRes02, trash2 + objFNTHeader.offsetFaceName, False)
+                        FileGet(fnum, strNonRes02, intResourcePos + objFNTHeader.offsetFaceName, False)
                         intContinue = strNonRes02.IndexOf(vbNullChar)
                         If intContinue >= 0 Then
                             strNonRes02 = strNonRes02.Substring(0, intContinue)
@@ -168,7 +168,7 @@ Partial Public Class Main
                         ' This reads the 60-byte field that follows the version and size fields,
                         ' cut at the first null. Only the first font resource fills
                         ' strFriendlyName.
-                        FileGet(fnum, strNonRes02, trash2 + Len(objFNTHeader.version) + Len(objFNTHeader.size), False)
+                        FileGet(fnum, strNonRes02, intResourcePos + Len(objFNTHeader.version) + Len(objFNTHeader.size), False)
                         strNonRes02 = strNonRes02.Trim()
                         intContinue = strNonRes02.IndexOf(vbNullChar)
                         If intContinue >= 0 Then
@@ -220,7 +220,7 @@ Partial Public Class Main
             End If
             If LIST Then
                 'Load the array
-                addToArray(strFileExtension, strFileOldName, strFoundry, strDesigner, strPostScriptName, trash, strFileOldName)
+                addToArray(strFileExtension, strFileOldName, strFoundry, strDesigner, strPostScriptName, strDirectoryName, strFileOldName)
             Else
                 ' A font reaches the unknown log only when both foundry and designer are blank.
                 If boolUnkLog AndAlso strFoundry = "" AndAlso strDesigner = "" Then

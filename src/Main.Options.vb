@@ -8,7 +8,7 @@ Partial Public Class Main
     Public Sub LoadFoundry()
         Dim TotalLineCount As Int32 = 0
         Dim LineCount As Int32 = 0
-        Dim TabLoc As Int32
+        Dim CommentLoc As Int32
 
         Dim strFields() As String
         Dim strErrMsg As String = "A required file: Foundries.txt is missing" & vbCrLf & _
@@ -79,8 +79,8 @@ Partial Public Class Main
                     ' An inline "#" in the second field cuts off the rest as a comment. The
                     ' remaining name is trimmed.
                     If InStr(strFields(1), "#") > 0 Then
-                        TabLoc = InStr(strFields(1), "#")
-                        arFoundry(LineCount, 1) = Trim(Strings.Left(strFields(1), TabLoc - 1))
+                        CommentLoc = InStr(strFields(1), "#")
+                        arFoundry(LineCount, 1) = Trim(Strings.Left(strFields(1), CommentLoc - 1))
                     Else
                         arFoundry(LineCount, 1) = strFields(1)
                     End If

@@ -9,13 +9,13 @@ Partial Public Class Main
 
         Dim strOldPath As String = ""
         Dim X As Integer = 0
-        Dim Z As Integer
+        Dim intPatterns As Integer
         Dim strMsg As String
         Dim enumFiles As ICollection(Of String)
         Dim strDest As String
         Dim strTestDrive As String
         Dim TestDrive As IO.DriveInfo
-        Dim strResponse As DialogResult
+        Dim cdResponse As DialogResult
 
         optCancel = False
         ' Each run counts and lists only its own files.
@@ -65,8 +65,8 @@ Partial Public Class Main
                         IIf(strDeleteDuplicates <> "", vbTab & "Delete duplicates has been set to 'Leave alone'" & vbCrLf & vbCrLf, "").ToString & _
                         "Expect processing from CD or DVD to take considerably longer than normal." & vbCrLf & vbCrLf & _
                         "Continue?"
-                strResponse = MessageBox.Show(strMsg, "CD-ROM?", MessageBoxButtons.YesNo)
-                If strResponse = DialogResult.No Then
+                cdResponse = MessageBox.Show(strMsg, "CD-ROM?", MessageBoxButtons.YesNo)
+                If cdResponse = DialogResult.No Then
                     btnStart.Text = "Start"
                     btnClose.Text = "Exit"
                     Return
@@ -81,15 +81,15 @@ Partial Public Class Main
 
         End If
 
-        Z = 0
-        If cbRaster.Checked = True Then Z += 1
-        If cbOTF.Checked = True Then Z += 1
-        ' TTF counts twice because that box adds two patterns, *.ttf and *.ttc. Z must equal the
-        ' number of patterns written below. For example, TTF plus OTF gives Z = 3 and arExt =
-        ' {"*.ttf", "*.ttc", "*.otf"}.
-        If cbTTF.Checked = True Then Z += 2
-        If cbType1.Checked = True Then Z += 1
-        If Z = 0 Then
+        intPatterns = 0
+        If cbRaster.Checked = True Then intPatterns += 1
+        If cbOTF.Checked = True Then intPatterns += 1
+        ' TTF counts twice because that box adds two patterns, *.ttf and *.ttc. intPatterns must
+        ' equal the number of patterns written below. For example, TTF plus OTF gives intPatterns =
+        ' 3 and arExt = {"*.ttf", "*.ttc", "*.otf"}.
+        If cbTTF.Checked = True Then intPatterns += 2
+        If cbType1.Checked = True Then intPatterns += 1
+        If intPatterns = 0 Then
             strMsg = "You must check at least one of the boxes under 'Fonts to process'" & vbCrLf & _
             "otherwise there's no reason to run the program ..." & vbCrLf & _
             "returning to the main form."
@@ -163,8 +163,8 @@ Partial Public Class Main
         FormDisable()
         Application.DoEvents()
 
-        ' Each checked box fills the next free slot, so X ends equal to Z.
-        ReDim arExt(0 To (Z - 1))
+        ' Each checked box fills the next free slot, so X ends equal to intPatterns.
+        ReDim arExt(0 To (intPatterns - 1))
         'Establish the extensions list for the enumeration of files
         X = 0
         If cbRaster.Checked = True Then

@@ -119,37 +119,37 @@ Partial Public Class Main
     End Function
     Private Sub BuildHTML()
 
-        Dim fname As Integer
+        Dim fnum As Integer
         Dim pline As String
         Dim arFields() As String
-        Dim blair() As String = New String() {"", "", "", "", ""}
+        Dim arPrevFields() As String = New String() {"", "", "", "", ""}
         Dim strFFN As String = ""
         Dim strExt As String = ""
         Dim strOrgPath As String = ""
 
 
-        fname = FreeFile()
+        fnum = FreeFile()
 
-        FileOpen(fname, strLogFilePath + "\" + "FontOrg.htm", OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
+        FileOpen(fnum, strLogFilePath + "\" + "FontOrg.htm", OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
 
-        PrintLine(fname, "<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.01 Strict//EN"">")
-        PrintLine(fname, "<html>")
-        PrintLine(fname, "<head>")
-        PrintLine(fname, "<title>FontOrg Font XREF</title>")
-        PrintLine(fname, "</head>")
-        PrintLine(fname, "<style type=""text/css"">")
-        PrintLine(fname, "<!--")
-        PrintLine(fname, ".ind25 { padding-left: 25pt; }")
-        PrintLine(fname, ".ind50 { padding-left: 50pt; }")
-        PrintLine(fname, ".ind75 { padding-left: 75pt; }")
-        PrintLine(fname, ".ind100 { padding-left: 100pt; }")
-        PrintLine(fname, "-->")
-        PrintLine(fname, "</style>")
-        PrintLine(fname, "<body>")
-        PrintLine(fname, "FontOrg - font organization program<br/>")
-        PrintLine(fname, "Explorer based cross reference<br/>")
-        PrintLine(fname, "(c) 2006-2012 Example Author<br/>")
-        PrintLine(fname, "<br/>")
+        PrintLine(fnum, "<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.01 Strict//EN"">")
+        PrintLine(fnum, "<html>")
+        PrintLine(fnum, "<head>")
+        PrintLine(fnum, "<title>FontOrg Font XREF</title>")
+        PrintLine(fnum, "</head>")
+        PrintLine(fnum, "<style type=""text/css"">")
+        PrintLine(fnum, "<!--")
+        PrintLine(fnum, ".ind25 { padding-left: 25pt; }")
+        PrintLine(fnum, ".ind50 { padding-left: 50pt; }")
+        PrintLine(fnum, ".ind75 { padding-left: 75pt; }")
+        PrintLine(fnum, ".ind100 { padding-left: 100pt; }")
+        PrintLine(fnum, "-->")
+        PrintLine(fnum, "</style>")
+        PrintLine(fnum, "<body>")
+        PrintLine(fnum, "FontOrg - font organization program<br/>")
+        PrintLine(fnum, "Explorer based cross reference<br/>")
+        PrintLine(fnum, "(c) 2006-2012 Example Author<br/>")
+        PrintLine(fnum, "<br/>")
 
         For Each pline In alWork
             ' Each line holds at least seven ';'-separated fields: 0-3 heading levels, 4 file
@@ -158,42 +158,42 @@ Partial Public Class Main
             strFFN = IO.Path.GetFileNameWithoutExtension(arFields(4))
             strExt = IO.Path.GetExtension(arFields(5))
             strOrgPath = Trim(arFields(6))
-            ' blair holds the previous row's fields, so a heading prints only when it changes.
-            ' This relies on alWork being sorted with equal groups adjacent, and a new top group
-            ' reprints levels 1 to 3.
-            If Not arFields(0) = blair(0) Then
-                blair(1) = ""
-                blair(2) = ""
-                blair(3) = ""
-                PrintLine(fname, "<b>" & arFields(0) & "</b><br/>")
+            ' arPrevFields holds the previous row's fields, so a heading prints only when it
+            ' changes. This relies on alWork being sorted with equal groups adjacent, and a new top
+            ' group reprints levels 1 to 3.
+            If Not arFields(0) = arPrevFields(0) Then
+                arPrevFields(1) = ""
+                arPrevFields(2) = ""
+                arPrevFields(3) = ""
+                PrintLine(fnum, "<b>" & arFields(0) & "</b><br/>")
             End If
 
-            If Not arFields(1) = blair(1) And Not arFields(1) = "" Then
-                PrintLine(fname, "<span class = ind25>" + arFields(1) + "</span><br/>")
+            If Not arFields(1) = arPrevFields(1) And Not arFields(1) = "" Then
+                PrintLine(fnum, "<span class = ind25>" + arFields(1) + "</span><br/>")
             End If
-            If Not arFields(2) = blair(2) And Not arFields(2) = "" Then
-                PrintLine(fname, "<span class = ind50>" + arFields(2) + "</span><br/>")
+            If Not arFields(2) = arPrevFields(2) And Not arFields(2) = "" Then
+                PrintLine(fnum, "<span class = ind50>" + arFields(2) + "</span><br/>")
             End If
-            If Not arFields(3) = blair(3) And Not arFields(3) = "" Then
-                PrintLine(fname, "<span class = ind75>" + arFields(3) + "</span><br/>")
+            If Not arFields(3) = arPrevFields(3) And Not arFields(3) = "" Then
+                PrintLine(fnum, "<span class = ind75>" + arFields(3) + "</span><br/>")
             End If
 
             ' Type 1 .pfb fonts are linked through the .pfm of the same base name.
             If strExt = ".pfb" Then
-                PrintLine(fname, "<span class = ind100><a href=""file://" & strOrgPath & "\" & strFFN & ".pfm""><em>" & strFFN & "</em></a></span><br/>")
+                PrintLine(fnum, "<span class = ind100><a href=""file://" & strOrgPath & "\" & strFFN & ".pfm""><em>" & strFFN & "</em></a></span><br/>")
             Else
-                PrintLine(fname, "<span class = ind100><a href=""file://" & strOrgPath & "\" & strFFN & strExt & """><em>" & strFFN & "</em></a></span><br/>")
+                PrintLine(fnum, "<span class = ind100><a href=""file://" & strOrgPath & "\" & strFFN & strExt & """><em>" & strFFN & "</em></a></span><br/>")
             End If
 
-            blair = arFields
+            arPrevFields = arFields
 
         Next
 
-        PrintLine(fname, "</body>")
-        PrintLine(fname, "</html>")
+        PrintLine(fnum, "</body>")
+        PrintLine(fnum, "</html>")
 
         Dim xclose(0) As Integer
-        xclose(0) = fname
+        xclose(0) = fnum
         FileClose(xclose)
 
         ' Opens the report with the default handler for .htm. Mono hands no document to the

@@ -22,7 +22,7 @@ Partial Public Class Main
         Dim name As String
         Dim strPath As String
         Dim tmp As String
-        Dim strLength As Integer
+        Dim iLength As Integer
 
         Ext = Path.GetExtension(foundfile)
         name = Path.GetFileNameWithoutExtension(foundfile)
@@ -59,10 +59,10 @@ Partial Public Class Main
             HandleOneInvalidFile(" file open error", foundfile)
             GoTo Done
         End Try
-        Dim lLOC As Long
+        Dim lFileLength As Long
 
-        lLOC = LOF(iFontFile)
-        If lLOC = 0 Then
+        lFileLength = LOF(iFontFile)
+        If lFileLength = 0 Then
             FileClose(iFontFile)
             HandleOneInvalidFile("zero length file", foundfile)
             GoTo Done
@@ -71,10 +71,10 @@ Partial Public Class Main
         Dim OTFOffsetBuff As OTFOffsetTable
         Dim OTFTableDirBuff As OTFTableDirEntry
         Dim TTCBuff As TTCHeader
-        Dim iTableCount As Integer
+        Dim iFontOffset As Integer
 
         'check for a font collection header first
-        If lLOC > Len(TTCBuff) Then
+        If lFileLength > Len(TTCBuff) Then
             ' Binary-mode FileGet positions are 1-based, so every byte offset read from the font
             ' is passed with 1 added.
             FileGet(iFontFile, TTCBuff, 1)
@@ -83,14 +83,14 @@ Partial Public Class Main
                 ' For a collection, this value is used as the byte offset of the first font's
                 ' offset table, and every later directory read adds it. For a single font it stays
                 ' 0.
-                iTableCount = intConvertMACULong(TTCBuff.offTableHi, TTCBuff.offTableLo)
-                FileGet(iFontFile, OTFOffsetBuff, iTableCount + 1)
+                iFontOffset = intConvertMACULong(TTCBuff.offTableHi, TTCBuff.offTableLo)
+                FileGet(iFontFile, OTFOffsetBuff, iFontOffset + 1)
                 ' The jump skips the extension checks and the file-name entry in the temporary
                 ' log, so collection files get only the line written after the name records.
                 GoTo HeaderRead
             End If
         End If
-        If lLOC >= Len(OTFOffsetBuff) Then
+        If lFileLength >= Len(OTFOffsetBuff) Then
             FileGet(iFontFile, OTFOffsetBuff, 1)
             If OTFOffsetBuff.sfntVersion = 256 Then
                 Ext = ".ttf"
@@ -102,11 +102,11 @@ Partial Public Class Main
         Print(intTempLog, foundfile & vbTab)
 HeaderRead:
 
-        Dim iTableSize As Integer
-        iTableSize = intConvertMACUInt(OTFOffsetBuff.numTables)
+        Dim iNumTables As Integer
+        iNumTables = intConvertMACUInt(OTFOffsetBuff.numTables)
         ' The file is rejected if it has no tables, or if the table directory alone would be
         ' larger than the whole file.
-        If iTableSize = 0 OrElse (iTableSize * Len(OTFTableDirBuff)) > lLOC Then
+        If iNumTables = 0 OrElse (iNumTables * Len(OTFTableDirBuff)) > lFileLength Then
             FileClose(iFontFile)
             HandleOneInvalidFile("invalid number of directory entries", foundfile)
             GoTo Done
@@ -115,12 +115,12 @@ HeaderRead:
         Dim strOTFTableDirBuffTAG As String = New String(Chr(32), 4)
         Dim i1 As Integer
 
-        For i1 = 1 To iTableSize
+        For i1 = 1 To iNumTables
             ' Each directory entry is read twice from the same position: once as the record, and
             ' once as text to get its tag.
-            FileGet(iFontFile, OTFTableDirBuff, iTableCount + 1 + Len(OTFOffsetBuff) + (i1 - 1) * Len(OTFTableDirBuff))
+            FileGet(iFontFile, OTFTableDirBuff, iFontOffset + 1 + Len(OTFOffsetBuff) + (i1 - 1) * Len(OTFTableDirBuff))
             Try
-                FileGet(iFontFile, strOTFTableDirBuffTAG, iTableCount + 1 + Len(OTFOffsetBuff) + (i1 - 1) * Len(OTFTableDirBuff))
+                FileGet(iFontFile, strOTFTableDirBuffTAG, iFontOffset + 1 + Len(OTFOffsetBuff) + (i1 - 1) * Len(OTFTableDirBuff))
             Catch ex As Exception
                 FileClose(iFontFile)
                 HandleOneInvalidFile("TDE error" & ex.Message, foundfile)
@@ -141,7 +141,7 @@ HeaderRead:
                     iNameLength = intConvertMACULong(OTFTableDirBuff.lengthHi, OTFTableDirBuff.lengthLo)
                     ' A name table whose length reaches the file size counts as absent and is
                     ' rejected below.
-                    If iNameLength >= lLOC Then iNameLength = 0
+                    If iNameLength >= lFileLength Then iNameLength = 0
                 Else
                     iNameLength = 0
                 End If
@@ -220,17 +220,17 @@ HeaderRead:
             End Try
 
             intID = intConvertMACUInt(NameRecord.nameID)
-            strLength = intConvertMACUInt(NameRecord.length)
-            If strLength = 0 Then
+            iLength = intConvertMACUInt(NameRecord.length)
+            If iLength = 0 Then
             Else
                 iPID = intConvertMACUInt(NameRecord.platformID)
                 ' Platform IDs above 4 are skipped because arResources only has rows 0 to 4.
                 If iPID > intElements Then
                 Else
                     iOffset = intConvertMACUInt(NameRecord.offset)
-                    ' Space(strLength) sizes the read to the record's byte length. The text offset
+                    ' Space(iLength) sizes the read to the record's byte length. The text offset
                     ' is relative to the name table start plus its storage offset.
-                    strTemp = Space(strLength)
+                    strTemp = Space(iLength)
                     Try
                         FileGet(iFontFile, strTemp, 1 + iNameOffset + iStorageStart + iOffset)
                     Catch
