@@ -204,8 +204,7 @@ Partial Public Class Main
 		arBytes2 = My.Computer.FileSystem.ReadAllBytes(file2)
 		
 		'' compare it
-		Dim bln as Boolean = arBytes1.SequenceEqual(arBytes2)
-		return bln
+		Return arBytes1.SequenceEqual(arBytes2)
 		
 	End Function
 	
@@ -224,7 +223,7 @@ Partial Public Class Main
         "from " & Application.StartupPath & vbNewLine &
                 "Please correct the error and retry."
 
-        style = CType(MsgBoxStyle.Critical, MsgBoxStyle)
+        style = MsgBoxStyle.Critical
         If Not File.Exists(Application.StartupPath & "\designers.txt") Then
             MsgBox(msg, style, "Missing File")
             Me.Close()
@@ -246,7 +245,7 @@ Partial Public Class Main
 		
         If aLine = "# reversed" Then
             msg = "This is already a reversed file.  Shall I try to restore the original file?"
-            style = CType(MsgBoxStyle.YesNo, MsgBoxStyle)
+            style = MsgBoxStyle.YesNo
             response = MsgBox(msg, style, "File Error")
             If response = MsgBoxResult.Yes Then
                 ' The current file is renamed first to free the name designers.txt, replacing the
@@ -297,7 +296,7 @@ Partial Public Class Main
         ' The output must be closed before it is renamed below.
         FileClose(fnum)
         msg = "This might be obvious - do you wish me to implement the reversed file?"
-        style = CType(MsgBoxStyle.YesNo, MsgBoxStyle)
+        style = MsgBoxStyle.YesNo
         response = MsgBox(msg, style, "Use New File?")
         If response = MsgBoxResult.Yes Then
             ' The previous file is kept as designers.old so the restore branch above can bring it

@@ -99,15 +99,12 @@ Partial Public Class Main
     ' --------------------------------------------------------------------------------
     Public Function AbbrevDir(ByVal strDirName As String) As String
 
-        Dim fntSource As Font
         Dim strAbbrev As String = String.Copy(strDirName)
-
-        fntSource = cboSource.Font
 
         ' ModifyString writes the shortened path back into strAbbrev's own buffer, which is why a
         ' copy is made first and the caller's string stays whole. The 300 pixel width with zero
         ' height limits only the width, and PathEllipsis drops middle folders first.
-        TextRenderer.MeasureText(strAbbrev, fntSource, New Size(300, 0), _
+        TextRenderer.MeasureText(strAbbrev, cboSource.Font, New Size(300, 0), _
             TextFormatFlags.ModifyString Or TextFormatFlags.PathEllipsis)
 
         Return strAbbrev
@@ -124,7 +121,6 @@ Partial Public Class Main
         Dim intLevel As Integer
         Dim strLevels() As String
         Dim sbLine As New StringBuilder
-        Dim strLine As String
 
         ' Fresh empty slots on each call mean a level whose selection matches no case below, such
         ' as NONE, adds an empty field and not one left from the last file.
@@ -203,8 +199,7 @@ Partial Public Class Main
         ' lower-cased it.
         sbLine.AppendFormat("{0};", fExt)
         sbLine.AppendFormat("{0};", fpath)
-        strLine = sbLine.ToString()
-        alWork.Add(strLine)
+        alWork.Add(sbLine.ToString())
 
     End Sub
 

@@ -227,10 +227,10 @@ Partial Public Class Main
                     ' Create log of unknowns
                     PrintLine(intUnkLog, Trim(strFileOldName) & Trim(strFileExtension) & vbTab & strFriendlyName)
                 End If
-                If strFileOldName.ToString.Length < 1 Then
-                    PrintLine(intFOLog, String.Format("Invalid filename {0}", strFileOldName.ToString))
+                If strFileOldName.Length < 1 Then
+                    PrintLine(intFOLog, String.Format("Invalid filename {0}", strFileOldName))
                 Else
-                    strDestinationDirectory = CreateNewDirectory(strFileExtension, strFileOldName.ToString, strFoundry, strDesigner, strPostScriptName)
+                    strDestinationDirectory = CreateNewDirectory(strFileExtension, strFileOldName, strFoundry, strDesigner, strPostScriptName)
                     ' Load & install the font before copying it
                     RetVal = AddFontResource(foundfile)
                     If RetVal > 0 Then
@@ -244,7 +244,7 @@ Partial Public Class Main
                         ' directory missing; create new directory
                         My.Computer.FileSystem.CreateDirectory(cboDestination.Text & strDestinationDirectory)
                     End If
-                    strFileNewName = strFileOldName.ToString
+                    strFileNewName = strFileOldName
                     If Not IsValidFileName(strFileNewName) Then
                         strFileNewName = FixFileName(strFileNewName)
                     End If
@@ -381,12 +381,12 @@ L0:     'goto point for errors
         End If
         If LIST Then
             'load the array
-            addToArray(strFileExtension, strFileOldName.ToString, strFoundry, strDesigner, strPostScriptName, strDirectoryName, strFileOldName)
+            addToArray(strFileExtension, strFileOldName, strFoundry, strDesigner, strPostScriptName, strDirectoryName, strFileOldName)
             ' In list mode the font is only recorded. No file is touched, and the unknown logging
             ' is skipped.
             GoTo L1
         End If
-        strDestinationDirectory = CreateNewDirectory(strFileExtension, strFileOldName.ToString, strFoundry, strDesigner, strPostScriptName)
+        strDestinationDirectory = CreateNewDirectory(strFileExtension, strFileOldName, strFoundry, strDesigner, strPostScriptName)
         ' UNICODE - check for special characters and handle accordingly
 L0:     'goto point for errors
         If Not IsValidPathName(strDestinationDirectory) Then
@@ -399,7 +399,7 @@ L0:     'goto point for errors
 
         ' strFileOldName may have been changed by FixFileName, so the original base name is
         ' restored before building target names.
-        strFileOldName = strfileoldbase.ToString
+        strFileOldName = strfileoldbase
         ' If successful; put the file to the destination directory
         Print(intFOLog, IIf(COPY, "Copi", "Mov").ToString & "ed to " & cboDestination.Text & strDestinationDirectory & strFileOldName & myExts(0))
         ' copy all .pfm, .cfg .inf and .afm files to the target
@@ -456,12 +456,12 @@ L0:     'goto point for errors
         Next intI
 
         If boolUnkLog AndAlso strFoundry = "" AndAlso strDesigner = "" Then
-            PrintUnknown(strFileExtension, strfileoldbase.ToString, strCopyright)
+            PrintUnknown(strFileExtension, strfileoldbase, strCopyright)
         End If
         ' This runs when either value is blank, so with both logs on, a font missing both is
         ' written twice.
         If boolExtUnkLog AndAlso (strFoundry = "" Or strDesigner = "") Then
-            PrintUnknown(strFileExtension, strfileoldbase.ToString, "")
+            PrintUnknown(strFileExtension, strfileoldbase, "")
             Print(intUnkLog, vbTab & "Foundry:  " & strCopyright)
             PrintLine(intUnkLog, IIf(strFoundry <> "", " (identified as " & strFoundry & ")", ""))
             If strDesigner <> "" Then

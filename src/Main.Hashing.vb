@@ -358,10 +358,7 @@ Partial Public Class Main
         My.Settings.mruDestination = ""
         My.Settings.Save()
 
-        Dim msg As String = "All default entries have been deleted."
-        Dim style As MsgBoxStyle = MsgBoxStyle.Information
-        Const title As String = "Done!"
-        MsgBox(msg, style, title)
+        MsgBox("All default entries have been deleted.", MsgBoxStyle.Information, "Done!")
     End Sub ' CLEAR REGISTRY '
 
 #Region "Serialize/Deserialize"
@@ -434,7 +431,6 @@ Partial Public Class Main
 
     Function GenerateHash(ByVal file_name As String) As String
         Dim md5 As System.Security.Cryptography.MD5 = System.Security.Cryptography.MD5.Create()
-        Dim p As String
         Dim b() As Byte
 
         ' FileShare.Read still lets other programs read the file while it is hashed.
@@ -446,9 +442,7 @@ Partial Public Class Main
 
         ' The result is lowercase hex, while GenerateHashMine gives uppercase. Keys from the two
         ' would never match in DestDict, so only one of them should fill it.
-        p = PrintByteArray(b)
-
-        Return p
+        Return PrintByteArray(b)
     End Function
 
     Function PrintByteArray(ByVal array() As Byte) As String

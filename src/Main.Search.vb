@@ -192,9 +192,7 @@ Partial Public Class Main
         PrintLine(fnum, "</body>")
         PrintLine(fnum, "</html>")
 
-        Dim xclose(0) As Integer
-        xclose(0) = fnum
-        FileClose(xclose)
+        FileClose(fnum)
 
         ' Opens the report with the default handler for .htm. Mono hands no document to the
         ' desktop's opener, so there the opener, xdg-open, is started itself.

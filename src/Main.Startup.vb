@@ -15,9 +15,7 @@ Partial Public Class Main
                     Case "/d", "/D" ' delete this application's entries from the registry !!!
                         Try
                             DeleteSetting(My.Application.Info.Title, "Settings")
-                            Dim regDeletedMsg As String = "FontOrgs entries have been deleted from the registry"
-                            Dim regDeletedTitle As String = "Registry Deletion"
-                            MessageBox.Show(regDeletedMsg, regDeletedTitle, MessageBoxButtons.OK)
+                            MessageBox.Show("FontOrgs entries have been deleted from the registry", "Registry Deletion", MessageBoxButtons.OK)
                             Me.Close()
                         Catch ex As Exception
                         End Try
@@ -251,7 +249,6 @@ Partial Public Class Main
 
         Dim NoExt As String = System.IO.Path.GetFileNameWithoutExtension(foundfile)
         Dim Dirname As String = System.IO.Path.GetDirectoryName(foundfile)
-        Dim str As String
         Dim companion As String
         Dim i As Integer
         Dim arExtensions() As String = {".pfb", ".pfm", ".cfg", _
@@ -263,8 +260,7 @@ Partial Public Class Main
         For i = 1 To UBound(arExtensions)
             companion = Dirname & "\" & NoExt & arExtensions(i)
             If IO.File.Exists(companion) Then
-                str = strMethod
-                Select Case str
+                Select Case strMethod
                     Case "Recycle"
                         FileIO.FileSystem.DeleteFile(companion, UIOption.OnlyErrorDialogs, RecycleOption.SendToRecycleBin)
                     Case "Directly"
@@ -301,14 +297,14 @@ Partial Public Class Main
     Private Function intConvertMACUInt(ByVal i As Short) As Integer
         ' Swap the Most Significant Byte (High Order) and the 
         ' Least Significant Byte (Low Order)
-        Return (((i >> 8) And 255) + CInt(i << 8)) And 65535
+        Return (((i >> 8) And 255) + (i << 8)) And 65535
     End Function
 
     Private Function intConvertMACULong(ByVal hi As Short, ByVal lo As Short) As Integer
         ' hi is the high Order 2 bytes
         ' lo is the low order 2 bytes
         ' to convert a hex value of &HFEDC & BA98 is the same as a hex value of &HDCFE98BA
-        Dim Temp As Integer = CInt(intConvertMACUInt(hi))
+        Dim Temp As Integer = intConvertMACUInt(hi)
         ' Values of 32768 or more would overflow Integer in 65536 * Temp, so they return 0. For
         ' example hi &H0100 and lo &H0200 swap to 1 and 2, giving 65536 + 2 = 65538.
         If Temp < 32768 Then
@@ -322,13 +318,13 @@ Partial Public Class Main
     ''' A low byte of &amp;H80 or more lands in the sign bit and gives a negative result.
     ''' </summary>
     Private Shared Function lngConvertMacU64(ByVal U As Long) As Long
-        Return ((U >> 56) And 255) + ((CLng((U >> 48) And 255)) << 8) + _
-                                     ((CLng((U >> 40) And 255)) << 16) + _
-                                     ((CLng((U >> 32) And 255)) << 24) + _
-                                     ((CLng((U >> 24) And 255)) << 32) + _
-                                     ((CLng((U >> 16) And 255)) << 40) + _
-                                     ((CLng((U >> 8) And 255)) << 48) + _
-                                     ((CLng(U And 255)) << 56)
+        Return ((U >> 56) And 255) + (((U >> 48) And 255) << 8) + _
+                                     (((U >> 40) And 255) << 16) + _
+                                     (((U >> 32) And 255) << 24) + _
+                                     (((U >> 24) And 255) << 32) + _
+                                     (((U >> 16) And 255) << 40) + _
+                                     (((U >> 8) And 255) << 48) + _
+                                     ((U And 255) << 56)
     End Function
 
     Public Function IsValidFileName(ByVal name As String) As Boolean

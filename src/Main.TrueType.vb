@@ -21,7 +21,6 @@ Partial Public Class Main
         Dim Ext As String
         Dim name As String
         Dim strPath As String
-        Dim tmp As String
         Dim iLength As Integer
 
         Ext = Path.GetExtension(foundfile)
@@ -39,11 +38,9 @@ Partial Public Class Main
         bresfound = False
         Print(intFOLog, vbTab & name & Ext & vbTab)
 
-        tmp = foundfile
         ' AddFontResource serves only as a validity test. A font it accepts is removed again at
         ' once so it does not stay installed, and one it rejects is logged as invalid and skipped.
         Dim Ret As Integer = AddFontResource(foundfile)
-        foundfile = tmp
         If Ret > 0 Then
             RemoveFontResource(foundfile)
         Else
@@ -366,7 +363,7 @@ HeaderRead:
             strFontFamily = unKnown
         End If
         If boolUnkLog Then
-            PrintLine(intUnkLog, "*v " & strVendID & " " & name.ToString)
+            PrintLine(intUnkLog, "*v " & strVendID & " " & name)
             If strFontCopyRight = "" AndAlso strFontDesigner = "" Then
                 PrintLine(intUnkLog, Trim(name) & Trim(Ext) & vbTab & strFontFoundry)
             End If
@@ -395,11 +392,11 @@ HeaderRead:
         If LIST Then
             addToArray(Ext, name, strFontCopyRight, strFontDesigner, strFontFamily, strPath, name)
         Else
-            If name.ToString.Length < 1 Then
-                PrintLine(intFOLog, String.Format("Invalid filename {0}", name.ToString))
+            If name.Length < 1 Then
+                PrintLine(intFOLog, String.Format("Invalid filename {0}", name))
                 GoTo Done
             End If
-            strNewDirectory = CreateNewDirectory(Ext, name.ToString, strFontCopyRight, strFontDesigner, strFontFamily)
+            strNewDirectory = CreateNewDirectory(Ext, name, strFontCopyRight, strFontDesigner, strFontFamily)
 
             If Not IsValidPathName(strNewDirectory) Then
                 strNewDirectory = FixPathName(strNewDirectory)
@@ -428,7 +425,7 @@ Done:
 
         strDestExt = Path.GetExtension(FoundFile).ToLower
         strDestFileName = Path.GetFileNameWithoutExtension(FoundFile)
-        strDest = strDestFileName.ToString
+        strDest = strDestFileName
         strsourcePath = Path.GetDirectoryName(FoundFile)
         ii = 1
         ' A leading backslash is added so the folder paths built below join correctly to the
@@ -489,7 +486,7 @@ Done:
             Catch
                 ' A different file of the same name retries with a numbered name such as
                 ' "Sans(1).ttf", then "Sans(2).ttf".
-                strDest = strDestFileName.ToString & "(" & ii & ")" ' if it already exists then make new name and loop back
+                strDest = strDestFileName & "(" & ii & ")" ' if it already exists then make new name and loop back
                 ii += 1
                 strMovePath = cboDestination.Text & strNewDirectory & strDest & strDestExt
                 Continue Do

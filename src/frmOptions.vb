@@ -108,11 +108,8 @@ Public Class frmOptions
     End Sub
 
     Private Sub btnSoundTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSoundTest.Click
-        Dim Sound As String
-
-        Sound = tbSound.Text
         Try
-            My.Computer.Audio.Play(Sound, AudioPlayMode.Background)
+            My.Computer.Audio.Play(tbSound.Text, AudioPlayMode.Background)
         Catch ex As Exception
             ' Any failure with the chosen file, including an empty path, falls back to this fixed
             ' file.
