@@ -431,7 +431,7 @@ Partial Public Class Main
                         End If
 
                     Else
-                        s.Append("_unknown\")
+                        s.Append(unKnown & "\")
                     End If
 
                 Case "Alpha by Family"
@@ -444,7 +444,7 @@ Partial Public Class Main
                             s.Append("#\")
                         End If
                     Else
-                        s.Append("_unknown\")
+                        s.Append(unKnown & "\")
                     End If
 
             End Select
