@@ -195,7 +195,7 @@ Partial Public Class Main
     End Sub
 
 	Private Function CompareFiles(file1 As String, file2 As string) As Boolean
-		'' create two basic byte array and bool
+		'' create two basic byte arrays
 		Dim arBytes1 As Byte()
 		Dim arBytes2 As Byte()
 		

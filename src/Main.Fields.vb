@@ -17,14 +17,9 @@ Imports IWshRuntimeLibrary
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
     ' --------------------------------------------------------------------------------
     ' 11/13/2013
     '   Added help file and help menu.
-    ' --------------------------------------------------------------------------------
-
-#End Region
     ' --------------------------------------------------------------------------------
 
     Public Shared strArg As String() = {""}

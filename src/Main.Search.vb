@@ -5,10 +5,6 @@ Imports System.Text
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-#Region " 'Globals' and Enums "
-
-#End Region
-
     Public Function SearchAssumption(ByVal fname As String) As Integer
 
         Dim Idx As Integer
