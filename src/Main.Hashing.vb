@@ -82,7 +82,7 @@ Partial Public Class Main
     'works'
     Private Function GenerateHashMine(ByVal inputfilename As String) As String
         Dim chunk() As Byte ' byte array'
-        Dim amoutRead As Long = 0 'check how much has been read'
+        Dim amountRead As Long = 0 'check how much has been read'
         Dim md5Hash As New MD5CryptoServiceProvider
         Dim fs As System.IO.FileStream = File.OpenRead(inputfilename)
         Dim hashStringBase16 As String
@@ -104,14 +104,14 @@ Partial Public Class Main
 
         'TransformBlock() runs in every iteration, 
         'until the remaining bytes fit in one chunk. Then TransformFinal() is called. 
-        Do While fs.Length - amoutRead > chunk.Length()
+        Do While fs.Length - amountRead > chunk.Length()
             fs.Read(chunk, 0, chunk.Length)
-            amoutRead += md5Hash.TransformBlock(chunk, 0, chunk.Length, chunk, 0)
+            amountRead += md5Hash.TransformBlock(chunk, 0, chunk.Length, chunk, 0)
         Loop
-        fs.Read(chunk, 0, fs.Length - amoutRead)
+        fs.Read(chunk, 0, fs.Length - amountRead)
         ' Narrowing the Long count to an Integer here cannot overflow, because the remainder is
         ' never larger than chunk.Length.
-        md5Hash.TransformFinalBlock(chunk, 0, fs.Length - amoutRead)
+        md5Hash.TransformFinalBlock(chunk, 0, fs.Length - amountRead)
 
         'convert the hash byte array to a string of 32 hexadecimals, in uppercase, without dashes.'
         hashStringBase16 = BitConverter.ToString(md5Hash.Hash) 'convert to type string. result example: 18-3E-1C-82-51-5L'

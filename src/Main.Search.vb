@@ -74,14 +74,14 @@ Partial Public Class Main
         Return ""
     End Function
 
-    Public Function Searchvendors(ByVal strVendor As String) As struFoundryDesigner
+    Public Function SearchVendors(ByVal strVendor As String) As struFoundryDesigner
 
         Dim Idx As Integer      ' Array Index
-        Dim NewCopyright As New struFoundryDesigner
+        Dim FoundryDesigner As New struFoundryDesigner
         Dim strKey As String
         Dim i As Integer
 
-        If Len(strVendor) = 0 Then Return NewCopyright
+        If Len(strVendor) = 0 Then Return FoundryDesigner
 
 
         strKey = strVendor.ToLower
@@ -100,10 +100,10 @@ Partial Public Class Main
                 ' Vendor keys must match exactly, unlike the wildcard patterns used for foundry
                 ' and designer.
                 If strKey = arVendor(Idx, 0) And Not strKey = "" Then
-                    If NewCopyright.Designer = "" Then NewCopyright.Designer = arVendor(Idx, 2)
-                    If NewCopyright.Foundry = "" Then NewCopyright.Foundry = arVendor(Idx, 1)
-                    If boolUnkLog Then PrintLine(intUnkLog, String.Format("Designer {0} / Foundry {1} replaced from Vendor {2}", NewCopyright.Designer, NewCopyright.Foundry, strKey))
-                    Return NewCopyright
+                    If FoundryDesigner.Designer = "" Then FoundryDesigner.Designer = arVendor(Idx, 2)
+                    If FoundryDesigner.Foundry = "" Then FoundryDesigner.Foundry = arVendor(Idx, 1)
+                    If boolUnkLog Then PrintLine(intUnkLog, String.Format("Designer {0} / Foundry {1} replaced from Vendor {2}", FoundryDesigner.Designer, FoundryDesigner.Foundry, strKey))
+                    Return FoundryDesigner
                 End If
             Catch ex As ArgumentException
                 'poorly constructed regex allowed by program to error out, log silently

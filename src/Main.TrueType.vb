@@ -353,7 +353,7 @@ HeaderRead:
         ' The vendor ID from the OS/2 table is the last fallback, and it only fills values that
         ' are still empty.
         If strFontCopyRight = "" Or strFontDesigner = "" Then
-            manuf = Searchvendors(strVendID)
+            manuf = SearchVendors(strVendID)
             If strFontCopyRight = "" Then strFontCopyRight = manuf.Foundry
             If strFontDesigner = "" Then strFontDesigner = manuf.Designer
         End If
