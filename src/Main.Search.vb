@@ -298,7 +298,11 @@ Partial Public Class Main
         Dim Item As Object
 
         'add the current fname to comboBox items
-        fname = StrConv(fname, VbStrConv.ProperCase)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            ' Unix file names tell case apart, so the name is kept as given.
+        Else
+            fname = StrConv(fname, VbStrConv.ProperCase)
+        End If
 
         If which.ToLower = "source" Then
 

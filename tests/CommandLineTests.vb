@@ -11,7 +11,7 @@ Public Class CommandLineTests
         Assert.Contains("Foundry 2  adobe  Adobe", File.ReadAllText(debugLog))
         Assert.Contains("Designer 2  hermann zapf  Hermann Zapf", File.ReadAllText(debugLog))
         Assert.Contains("Source " & source.Path, printed)
-        Assert.Contains(source.Path.ToLower(), printed.Substring(printed.IndexOf("History ")).ToLower())
+        Assert.Contains(source.Path, printed.Substring(printed.IndexOf("History ")))
         Assert.Contains("Dialog Unknown command line option: An unknown command line option" & vbCrLf & "/q", printed)
         Assert.Contains("Visible True", printed)
     End Sub
